@@ -46,6 +46,10 @@ namespace AxWAVEEXCONTROLLib
 		{
 			// Lets the host's About Box verb call the control's own AboutBox method.
 			SetAboutBoxDelegate(new AboutBoxDelegate(AboutBox));
+			if (!OnWindows)
+			{
+				AttachByProgId();
+			}
 		}
 
 		/// <summary>
@@ -1180,6 +1184,58 @@ namespace AxWAVEEXCONTROLLib
 			if (AxWaveExCtrlEvent_OnConvertStreamEvent != null)
 			{
 				AxWaveExCtrlEvent_OnConvertStreamEvent(sender, e);
+			}
+		}
+
+		private static bool OnWindows
+		{
+			get
+			{
+				return Environment.OSVersion.Platform == PlatformID.Win32NT;
+			}
+		}
+
+		/// <summary>
+		/// Off Windows GetOcx gives no control and AttachInterfaces and CreateSink are never
+		/// called: the control comes from CreateObject by its ProgId, and the multicaster is
+		/// advised on the control's connection point, as CreateSink does through the cookie.
+		/// </summary>
+		private void AttachByProgId()
+		{
+			try
+			{
+				ocx = (WAVEEXCONTROLLib.IWaveExCtrl) Microsoft.VisualBasic.Interaction.CreateObject("WAVEEXCONTROLLib.WaveExCtrl", "");
+				System.Runtime.InteropServices.ComTypes.IConnectionPointContainer container = (System.Runtime.InteropServices.ComTypes.IConnectionPointContainer) ocx;
+				System.Runtime.InteropServices.ComTypes.IConnectionPoint point;
+				Guid events = typeof(WAVEEXCONTROLLib._IWaveExCtrlEvents).GUID;
+				int adviseCookie;
+				container.FindConnectionPoint(ref events, out point);
+				eventMulticaster = new AxWaveExCtrlEventMulticaster(this);
+				point.Advise(eventMulticaster, out adviseCookie);
+			}
+			catch (Exception)
+			{
+				// do nothing: as with AttachInterfaces, ocx may stay null.
+			}
+		}
+
+		/// <summary>
+		/// Mono's AxHost throws from SetVisibleCore and CreateHandle; off Windows the control
+		/// has no window of its own, so both are skipped there.
+		/// </summary>
+		protected override void SetVisibleCore(bool value)
+		{
+			if (OnWindows)
+			{
+				base.SetVisibleCore(value);
+			}
+		}
+
+		protected override void CreateHandle()
+		{
+			if (OnWindows)
+			{
+				base.CreateHandle();
 			}
 		}
 	}

@@ -271,6 +271,96 @@ namespace TONEDECODERLib {
         [System.Runtime.InteropServices.DispId(41)]
         void GetCenterFreqs(out double Frequency, out double secondFreq);
         /// <summary>
+        /// The monitor switches, the DTMF tuning object, the wave source the decoder listens to and
+        /// the keys received so far. They stand before WaveStreamEnd, which keeps its last slot.
+        /// </summary>
+        [System.Runtime.InteropServices.DispId(3)]
+        bool MonitorDTMF {
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(3)]
+            get;
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(3)]
+            [param: System.Runtime.InteropServices.In]
+            set;
+        }
+        [System.Runtime.InteropServices.DispId(4)]
+        bool MonitorMF {
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(4)]
+            get;
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(4)]
+            [param: System.Runtime.InteropServices.In]
+            set;
+        }
+        [System.Runtime.InteropServices.DispId(5)]
+        bool MonitorCallerID {
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(5)]
+            get;
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(5)]
+            [param: System.Runtime.InteropServices.In]
+            set;
+        }
+        [System.Runtime.InteropServices.DispId(6)]
+        bool MonitorTTY {
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(6)]
+            get;
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(6)]
+            [param: System.Runtime.InteropServices.In]
+            set;
+        }
+        [System.Runtime.InteropServices.DispId(7)]
+        bool MonitorCustomTone {
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(7)]
+            get;
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(7)]
+            [param: System.Runtime.InteropServices.In]
+            set;
+        }
+        [System.Runtime.InteropServices.DispId(8)]
+        bool MonitorSAME {
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(8)]
+            get;
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(8)]
+            [param: System.Runtime.InteropServices.In]
+            set;
+        }
+        [System.Runtime.InteropServices.DispId(9)]
+        IDTMFParams DTMFParams {
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(9)]
+            get;
+        }
+        [System.Runtime.InteropServices.DispId(10)]
+        object Source {
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(10)]
+            get;
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(10)]
+            [param: System.Runtime.InteropServices.In]
+            set;
+        }
+        [System.Runtime.InteropServices.DispId(12)]
+        string ReceivedDTMFs {
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(12)]
+            get;
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(12)]
+            [param: System.Runtime.InteropServices.In]
+            set;
+        }
+        /// <summary>
         /// DispId 39 is declared after 41. The vtable slot follows declaration order regardless of
         /// DispId, so this member must stay last.
         /// </summary>
@@ -396,6 +486,25 @@ namespace TONEDECODERLib {
         PT_EEA,
     }
     /// <summary>
+    /// The coclass interface: the type a host names the control by. CoClass points new at
+    /// PhoneToneDecoderClass; the members are those of IPhoneToneDecoder and the event interface.
+    /// </summary>
+    [System.Runtime.InteropServices.ComImport]
+    [System.Runtime.InteropServices.Guid("818DD928-DC2E-4BE6-8D15-52AC2A1A630E")]
+    [System.Runtime.InteropServices.CoClass(typeof(PhoneToneDecoderClass))]
+    public interface PhoneToneDecoder : IPhoneToneDecoder, _IPhoneToneDecoderEvents_Event {
+    }
+    /// <summary>
+    /// The .NET event view of _IPhoneToneDecoderEvents. Its add_ and remove_ accessors stand in
+    /// _IPhoneToneDecoderEvents_EventProvider, which the runtime binds through ComEventInterface;
+    /// C# cannot bind such methods to declared events, so the interface itself declares none.
+    /// </summary>
+    [System.Runtime.InteropServices.ComEventInterface(typeof(_IPhoneToneDecoderEvents), typeof(_IPhoneToneDecoderEvents_EventProvider))]
+    [System.Runtime.InteropServices.TypeLibType((short)16)]
+    [System.Runtime.InteropServices.ComVisible(false)]
+    public interface _IPhoneToneDecoderEvents_Event {
+    }
+    /// <summary>
     /// The creatable coclass wrapper. Constructing it with new asks COM to create the object
     /// registered under this Guid, so that class must be registered on the machine or construction
     /// throws a COMException. ClassInterface 0 means no class interface is generated; callers use
@@ -439,6 +548,92 @@ namespace TONEDECODERLib {
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispId(41)]
         public virtual extern void GetCenterFreqs(out double Frequency, out double secondFreq);
+        [System.Runtime.InteropServices.DispId(3)]
+        public virtual extern bool MonitorDTMF {
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(3)]
+            get;
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(3)]
+            [param: System.Runtime.InteropServices.In]
+            set;
+        }
+        [System.Runtime.InteropServices.DispId(4)]
+        public virtual extern bool MonitorMF {
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(4)]
+            get;
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(4)]
+            [param: System.Runtime.InteropServices.In]
+            set;
+        }
+        [System.Runtime.InteropServices.DispId(5)]
+        public virtual extern bool MonitorCallerID {
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(5)]
+            get;
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(5)]
+            [param: System.Runtime.InteropServices.In]
+            set;
+        }
+        [System.Runtime.InteropServices.DispId(6)]
+        public virtual extern bool MonitorTTY {
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(6)]
+            get;
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(6)]
+            [param: System.Runtime.InteropServices.In]
+            set;
+        }
+        [System.Runtime.InteropServices.DispId(7)]
+        public virtual extern bool MonitorCustomTone {
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(7)]
+            get;
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(7)]
+            [param: System.Runtime.InteropServices.In]
+            set;
+        }
+        [System.Runtime.InteropServices.DispId(8)]
+        public virtual extern bool MonitorSAME {
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(8)]
+            get;
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(8)]
+            [param: System.Runtime.InteropServices.In]
+            set;
+        }
+        [System.Runtime.InteropServices.DispId(9)]
+        public virtual extern IDTMFParams DTMFParams {
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(9)]
+            get;
+        }
+        [System.Runtime.InteropServices.DispId(10)]
+        public virtual extern object Source {
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(10)]
+            get;
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(10)]
+            [param: System.Runtime.InteropServices.In]
+            set;
+        }
+        [System.Runtime.InteropServices.DispId(12)]
+        public virtual extern string ReceivedDTMFs {
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(12)]
+            get;
+            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispId(12)]
+            [param: System.Runtime.InteropServices.In]
+            set;
+        }
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispId(39)]
         public virtual extern void WaveStreamEnd();

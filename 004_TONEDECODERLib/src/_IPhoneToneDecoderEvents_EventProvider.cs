@@ -738,8 +738,11 @@ namespace TONEDECODERLib
         }
         public void Dispose()
         {
-            // Runs the finalization logic directly, while the object is still reachable.
-            Finalize();
+            // Runs the finalization logic directly, while the object is still reachable, through
+            // reflection, because Finalize cannot be called directly from C#.
+            GetType().GetMethod("Finalize",
+                System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic)
+                .Invoke(this, null);
             // Keeps the finalizer from running that logic a second time after Dispose.
             System.GC.SuppressFinalize(this);
         }

@@ -50,5 +50,26 @@ namespace SPECTRUMVIEWLib
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         public virtual extern void AboutBox();
     }
+
+    /// <summary>
+    /// The coclass interface the wrapper names the control by. CoClass points new at
+    /// SpectrumViewClass; the members come from ISpectrumView and the event interface.
+    /// </summary>
+    [System.Runtime.InteropServices.Guid("C185C6C1-123C-4C75-B506-E64FE8DAFDD9")]
+    [System.Runtime.InteropServices.CoClass(typeof(SpectrumViewClass))]
+    [System.Runtime.InteropServices.ComImport()]
+    public interface SpectrumView : ISpectrumView, _ISpectrumViewEvents_Event {
+    }
+
+    /// <summary>
+    /// The .NET event view of _ISpectrumViewEvents. Its add_ and remove_ accessors stand in
+    /// _ISpectrumViewEvents_EventProvider, which the runtime binds through ComEventInterface; C#
+    /// cannot bind such methods to declared events, so the interface itself declares none.
+    /// </summary>
+    [System.Runtime.InteropServices.ComEventInterface(typeof(_ISpectrumViewEvents), typeof(_ISpectrumViewEvents_EventProvider))]
+    [System.Runtime.InteropServices.TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FHidden)]
+    [System.Runtime.InteropServices.ComVisible(false)]
+    public interface _ISpectrumViewEvents_Event {
+    }
 }
 #pragma warning restore CS1591

@@ -704,7 +704,9 @@ namespace WAVEEXCONTROLLib
 
         public void Dispose()
         {
-            this.Finalize();
+            // Finalize cannot be called directly from C#, so the cleanup runs through reflection.
+            GetType().GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic)
+                .Invoke(this, null);
             GC.SuppressFinalize(this);
         }
     }
@@ -734,6 +736,60 @@ namespace WAVEEXCONTROLLib
         [DispId(-552)]
         void AboutBox();
 
+        [DispId(1)]
+        int PlayBufferLength
+        {
+            get;
+            set;
+        }
+
+        [DispId(2)]
+        int RecordBufferLength
+        {
+            get;
+            set;
+        }
+
+        [DispId(3)]
+        string RecordFormatName
+        {
+            [return: MarshalAs(UnmanagedType.BStr)] get;
+            [param: MarshalAs(UnmanagedType.BStr)] set;
+        }
+
+        [DispId(4)]
+        string RecordFormatID
+        {
+            [return: MarshalAs(UnmanagedType.BStr)] get;
+            [param: MarshalAs(UnmanagedType.BStr)] set;
+        }
+
+        [DispId(5)]
+        string WaveOutDevice
+        {
+            [return: MarshalAs(UnmanagedType.BStr)] get;
+            [param: MarshalAs(UnmanagedType.BStr)] set;
+        }
+
+        [DispId(6)]
+        string WaveInDevice
+        {
+            [return: MarshalAs(UnmanagedType.BStr)] get;
+            [param: MarshalAs(UnmanagedType.BStr)] set;
+        }
+
+        [DispId(7)]
+        int WaveOutNumDevs
+        {
+            get;
+        }
+
+        [DispId(8)]
+        int WaveInNumDevs
+        {
+            get;
+        }
+
         [DispId(9)]
         [return: MarshalAs(UnmanagedType.BStr)]
         string WaveInGetDeviceName(int DeviceID);
@@ -758,6 +814,87 @@ namespace WAVEEXCONTROLLib
         [DispId(14)]
         void RecordStop();
 
+        [DispId(15)]
+        WaveFormat PlaybackFormat
+        {
+            [return: MarshalAs(UnmanagedType.Interface)] get;
+        }
+
+        [DispId(16)]
+        WaveFormat RecordFormat
+        {
+            [return: MarshalAs(UnmanagedType.Interface)] get;
+        }
+
+        [DispId(17)]
+        bool ReserveProp3
+        {
+            get;
+            set;
+        }
+
+        [DispId(18)]
+        bool PlayPaused
+        {
+            get;
+            set;
+        }
+
+        [DispId(19)]
+        bool RecordPaused
+        {
+            get;
+            set;
+        }
+
+        [DispId(20)]
+        int PlayVolume
+        {
+            get;
+            set;
+        }
+
+        [DispId(21)]
+        object WaveInBuffer
+        {
+            [return: MarshalAs(UnmanagedType.Struct)] get;
+        }
+
+        [DispId(23)]
+        int WaveInDeviceID
+        {
+            get;
+            set;
+        }
+
+        [DispId(24)]
+        int WaveOutDeviceID
+        {
+            get;
+            set;
+        }
+
+        [DispId(25)]
+        string AboutUserName
+        {
+            [return: MarshalAs(UnmanagedType.BStr)] get;
+            [param: MarshalAs(UnmanagedType.BStr)] set;
+        }
+
+        [DispId(26)]
+        string AboutLicenseKey
+        {
+            [return: MarshalAs(UnmanagedType.BStr)] get;
+            [param: MarshalAs(UnmanagedType.BStr)] set;
+        }
+
+        [DispId(27)]
+        string AboutLicenseType
+        {
+            [return: MarshalAs(UnmanagedType.BStr)] get;
+            [param: MarshalAs(UnmanagedType.BStr)] set;
+        }
+
         /// <summary>
         /// UnmanagedType.Struct marshals the object as a VARIANT. A managed array passed here
         /// reaches the control as a SAFEARRAY inside that VARIANT.
@@ -768,13 +905,93 @@ namespace WAVEEXCONTROLLib
         [DispId(29)]
         bool ConvertFile([MarshalAs(UnmanagedType.BStr)] string InputFileName, [MarshalAs(UnmanagedType.BStr)] string OutputFileName);
 
+        [DispId(30)]
+        int RecordTimeOut
+        {
+            get;
+            set;
+        }
+
         [DispId(31)]
         [TypeLibFunc(64)]
         void SetReDirect(int Receiver, int pCBFun);
 
+        [DispId(32)]
+        object ControlInterface
+        {
+            [return: MarshalAs(UnmanagedType.IDispatch)] get;
+        }
+
+        [DispId(33)]
+        int PlayTotalSamples
+        {
+            get;
+        }
+
+        [DispId(34)]
+        int PlayPosition
+        {
+            get;
+            set;
+        }
+
         [DispId(35)]
         [TypeLibFunc(64)]
         void SetDestination(int Receiver, int pCBFun, ref int phWnd);
+
+        [DispId(36)]
+        bool IsPlaying
+        {
+            get;
+        }
+
+        [DispId(37)]
+        bool IsRecording
+        {
+            get;
+        }
+
+        [DispId(38)]
+        float Amplification
+        {
+            get;
+            set;
+        }
+
+        [DispId(39)]
+        int ReserveProp1
+        {
+            get;
+            set;
+        }
+
+        [DispId(40)]
+        int ReserveProp2
+        {
+            get;
+            set;
+        }
+
+        [DispId(42)]
+        string ReserveProp4
+        {
+            [return: MarshalAs(UnmanagedType.BStr)] get;
+            [param: MarshalAs(UnmanagedType.BStr)] set;
+        }
+
+        [DispId(43)]
+        string ReserveProp5
+        {
+            [return: MarshalAs(UnmanagedType.BStr)] get;
+            [param: MarshalAs(UnmanagedType.BStr)] set;
+        }
+
+        [DispId(41)]
+        bool SynchronizeEvents
+        {
+            get;
+            set;
+        }
 
         [DispId(44)]
         void ConvertStreamStart();
@@ -810,6 +1027,16 @@ namespace WAVEEXCONTROLLib
     [ComImport]
     public interface IWaveFormat
     {
+        /// <summary>
+        /// The format chosen by its index in WAVEFORMAT_INDEX; setting it selects that format.
+        /// </summary>
+        [DispId(1)]
+        WAVEFORMAT_INDEX FormatIndex
+        {
+            get;
+            set;
+        }
+
         [DispId(12)]
         void ResetDefault();
 
@@ -826,6 +1053,35 @@ namespace WAVEEXCONTROLLib
         [DispId(18)]
         [return: MarshalAs(UnmanagedType.Struct)]
         object GetRIFFHeader(int DataLen);
+    }
+    /// <summary>
+    /// The coclass interfaces the wrappers name the objects by. CoClass points new at the
+    /// creatable classes; the members come from IWaveExCtrl, IWaveFormat and the event interface.
+    /// </summary>
+    [ComImport]
+    [Guid("A56B53BD-C9A3-4C28-AF2A-7BB9DA97D2CF")]
+    [CoClass(typeof(WaveExCtrlClass))]
+    public interface WaveExCtrl : IWaveExCtrl, _IWaveExCtrlEvents_Event
+    {
+    }
+
+    [ComImport]
+    [Guid("C83CA30F-9258-4AC6-B163-CBD48E8348AD")]
+    [CoClass(typeof(WaveFormatClass))]
+    public interface WaveFormat : IWaveFormat
+    {
+    }
+
+    /// <summary>
+    /// The .NET event view of _IWaveExCtrlEvents. Its add_ and remove_ accessors stand in
+    /// _IWaveExCtrlEvents_EventProvider, which the runtime binds through ComEventInterface; C#
+    /// cannot bind such methods to declared events, so the interface itself declares none.
+    /// </summary>
+    [ComEventInterface(typeof(_IWaveExCtrlEvents), typeof(_IWaveExCtrlEvents_EventProvider))]
+    [TypeLibType(TypeLibTypeFlags.FHidden)]
+    [ComVisible(false)]
+    public interface _IWaveExCtrlEvents_Event
+    {
     }
 }
 
