@@ -289,5 +289,20 @@ namespace AxSPECTRUMVIEWLib
 				base.CreateHandle();
 			}
 		}
+
+		/// <summary>
+		/// Off Windows the wrapper has no window: a control given by CreateObject that draws
+		/// itself takes the wrapper's place on its parent.
+		/// </summary>
+		protected override void OnParentChanged(EventArgs e)
+		{
+			base.OnParentChanged(e);
+			Control drawn = ocx as Control;
+			if (!OnWindows && drawn != null && Parent != null)
+			{
+				drawn.Bounds = Bounds;
+				Parent.Controls.Add(drawn);
+			}
+		}
 	}
 }
