@@ -7,10 +7,6 @@ Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
     Implements ISettingsView
 
-    Private Const COM_PORT_INTERVAL = 100
-
-    Private Const MIN_MIC_VOLUME As Integer = 10
-
     Private WithEvents mModem As Modem
 
 
@@ -519,7 +515,7 @@ Partial Public Class MainForm
 
         Select Case mModel.Setups.RingsBeforeRedirect
             Case 1
-                lblRedirStatus.Text = Languages.lngSettings.SkypeToPhoneDirectForward()
+                lblRedirStatus.Text = Languages.lngSettings.SkypeToPhoneDirectForward
                 lblRedirect.Image = My.Resources.Resources.Redirect16x16
             Case Else
                 lblRedirStatus.Text = MyInits.Setups.RingsBeforeRedirect.ToString() + "  " + Languages.lngSettings.SkypeToPhoneRings
@@ -545,7 +541,7 @@ Partial Public Class MainForm
     Private Sub MainForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Select Case MyInits.Setups.RingsBeforeRedirect
             Case 1
-                lblRedirStatus.Text = Languages.lngSettings.SkypeToPhoneDirectForward()
+                lblRedirStatus.Text = Languages.lngSettings.SkypeToPhoneDirectForward
                 lblRedirect.Image = My.Resources.Resources.Redirect16x16
             Case Else
                 lblRedirStatus.Text = MyInits.Setups.RingsBeforeRedirect.ToString() + "  " + Languages.lngSettings.SkypeToPhoneRings

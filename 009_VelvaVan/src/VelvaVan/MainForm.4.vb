@@ -418,7 +418,7 @@ Partial Public Class MainForm
         ' Every incoming call is first recorded as missed. It is moved to received when answered
         ' by "B" or "06".
         ModemCallRegister.AddMissedCall(skypeHandle)
-        Dim call_ As SkypeManager.SkypeCall = mSkype.Item(skypeHandle)
+        Dim call_ As SkypeManager.SkypeCall = mSkype(skypeHandle)
 
         ' And binds tighter than Or. A non-own call is rejected while another call is active, and
         ' every call is rejected when SkypeToPhoneDisable is set.

@@ -500,7 +500,7 @@ Partial Public Class MainForm
 
     Public Sub HeadSet_Inactive()
         btnRedirect.Enabled = False
-        Dim my_ring As Integer = MyInits.Setups.RingsBeforeRedirect()
+        Dim my_ring As Integer = MyInits.Setups.RingsBeforeRedirect
         ' Restores the icon that matches the current ring setting once the headset is no longer
         ' active.
         Select Case my_ring
@@ -542,7 +542,7 @@ Partial Public Class MainForm
         ' Settings are re-read after the wizard exits so the labels below show the current values.
         MyInits.ReadLocalSettings()
         WindowState() = FormWindowState.Normal
-        If MyInits.Setups.RingsBeforeRedirect() = 1 Then
+        If MyInits.Setups.RingsBeforeRedirect = 1 Then
             lblRedirStatus.Text() = lngSettings.SkypeToPhoneDirectForward
             lblRedirect.Image() = My.Resources.Redirect16x16
         Else

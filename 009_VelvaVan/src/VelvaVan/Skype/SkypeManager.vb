@@ -33,6 +33,26 @@ Public Class SkypeManager
     Private PingToLost As Byte
     Private APIStatus As skypeAPIStatus
 
+    ''' <summary>
+    ''' Creates the messenger, the timer and the managers, and hands the profile and contacts
+    ''' replies to the managers. No call is the conference master yet (-1).
+    ''' </summary>
+    Public Sub New()
+        skypeUsersQueue = New Queue(Of String)
+        skypeActiveCallsHash = New Dictionary(Of Int32, SkypeCall)
+        skypeChatHash = New Dictionary(Of String, SkypeChatMessage)
+        skypeMasterCallID = -1
+        Communicator = New SkypeWindowMessager()
+        tmrAPIConnectionTimeOut = New System.Windows.Forms.Timer()
+        tmrAPIConnectionTimeOut.Interval = 5000
+        mProfileManager = New ProfileManager(Communicator)
+        mContactManager = New ContactManager(Communicator)
+        AddHandler ProfileMessage, AddressOf mProfileManager.ReadProfile
+        AddHandler ContactListMessage, AddressOf mContactManager.ReadContactList
+        AddHandler ContactsMessage, Sub(message As String) mContactManager.ReadContact(message, AuthoAddContacts)
+        AddHandler skypeRespond, AddressOf RespondHandler
+    End Sub
+
 
     Public Function Connect() As Boolean
         Communicator.Connect()
