@@ -123,7 +123,7 @@ Public Class SMSBase
         If sevenBit AndAlso skip > 0 Then
             Dim fillBits As Integer = (7 - (skip * 8) Mod 7) Mod 7
             Dim shifted As New List(Of Byte)
-            For bit As Integer = skip * 8 + fillBits To length * 8 - 8 Step 8
+            For bit As Integer = skip * 8 + fillBits To length * 8 - 1 Step 8
                 Dim value As Integer = data(bit \ 8) >> (bit Mod 8)
                 If bit Mod 8 > 0 AndAlso bit \ 8 + 1 < length Then value = value Or (CInt(data(bit \ 8 + 1)) << (8 - bit Mod 8))
                 shifted.Add(CByte(value And &HFF))
