@@ -19,20 +19,20 @@ Module SkypeConfig
         myPath = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData
         k = 0
         For i = 1 To Len(myPath)
-            If Mid(myPath, i, 1) = "\" Then
+            If Mid(myPath, i, 1) = IO.Path.DirectorySeparatorChar Then
                 position(k) = i
                 k = k + 1
             End If
         Next
 
         CurrentUser = MainForm.mSkype.Profile.Handle
-        myPath = Left(myPath, position(k - 3)) & "skype\" & CurrentUser & "\"
+        myPath = IO.Path.Combine(Left(myPath, position(k - 3)), "skype", CurrentUser)
 
         Try
             m_xmld = New XmlDocument
-            m_xmld.Load(myPath & "config.xml")
+            m_xmld.Load(IO.Path.Combine(myPath, "config.xml"))
             Call WriteNode("/config/UI/General/AddToContactsWizardDisabled", "1")
-            m_xmld.Save(myPath & "config.xml")
+            m_xmld.Save(IO.Path.Combine(myPath, "config.xml"))
         Catch ex As Exception
         End Try
     End Sub

@@ -42,6 +42,7 @@ Public Class SkypeManager
         skypeActiveCallsHash = New Dictionary(Of Int32, SkypeCall)
         skypeChatHash = New Dictionary(Of String, SkypeChatMessage)
         skypeMasterCallID = -1
+        APIStatus = skypeAPIStatus.NoConnection
         Communicator = New SkypeWindowMessager()
         tmrAPIConnectionTimeOut = New System.Windows.Forms.Timer()
         tmrAPIConnectionTimeOut.Interval = 5000
