@@ -1,0 +1,52 @@
+Imports VelvaVan.Skype
+
+''' <summary>
+''' SkypeManager with its window messenger against the Skype client stand-in, through the native
+''' window-message stand-in.
+''' </summary>
+Public Class SkypeManagerTests
+    Implements IClassFixture(Of SkypeStandIn)
+
+    Private mSkype As SkypeStandIn
+
+    Public Sub New(ByVal skype As SkypeStandIn)
+        mSkype = skype
+    End Sub
+
+    <Fact>
+    Public Sub AttachesLoadsProfileAndContactsAndFollowsACallAndAChat()
+        Dim manager As New SkypeManager
+        Dim contactsLoaded As Boolean = False
+        Dim seen As New List(Of String)
+        AddHandler manager.skypeContactsLoaded, Sub() contactsLoaded = True
+        AddHandler manager.skypeIncommingCall, Sub(handle) seen.Add("ringing " & handle)
+        AddHandler manager.skypeCallInProgress, Sub(handle) seen.Add("in progress " & handle)
+        AddHandler manager.skypeCallEnded, Sub(handle) seen.Add("ended " & handle)
+        AddHandler manager.ChatMessageRead, Sub(message) seen.Add("chat " & message.PartnerHandle & ": " & message.Body)
+
+        manager.Connect()
+        Assert.True(SkypeStandIn.WaitFor(Function() contactsLoaded))
+        Assert.Equal("velvavan.user", manager.Profile.Handle)
+        Assert.Equal(1000.0, manager.Profile.PSTNBalance)
+        Dim contactHandles As New List(Of String)
+        For Each contact As SkypeUser In manager.skypeGetContacts
+            contactHandles.Add(contact.Handle & "=" & contact.SpeedDial)
+        Next
+        Assert.Equal({"alice.example=101", "bob.example=102", "carol.example=103", "echo123=104"}, contactHandles.ToArray())
+
+        mSkype.Control("RING bob.example")
+        Assert.True(SkypeStandIn.WaitFor(Function() seen.Count = 1))
+        mSkype.Control("ANSWER bob.example")
+        Assert.True(SkypeStandIn.WaitFor(Function() seen.Count = 2))
+        Assert.Equal(1, manager.skypeGetActiveCallsNumber)
+        Assert.Equal("bob.example", manager("bob.example").PartnerHandle)
+        mSkype.Control("HANGUP bob.example")
+        Assert.True(SkypeStandIn.WaitFor(Function() seen.Count = 3))
+        Assert.Equal(-1, manager("bob.example").Id)
+
+        mSkype.Control("CHAT alice.example call me at home")
+        Assert.True(SkypeStandIn.WaitFor(Function() seen.Count = 4))
+        Assert.Equal({"ringing bob.example", "in progress bob.example", "ended bob.example", "chat alice.example: call me at home"}, seen.ToArray())
+    End Sub
+
+End Class
