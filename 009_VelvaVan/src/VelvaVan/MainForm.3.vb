@@ -363,8 +363,17 @@ Partial Public Class MainForm
                                    & "Stack Trace" & e.Exception.StackTrace)
     End Sub
 
+    ''' <summary>
+    ''' MainForm_Load aborts this thread when it is done; the splash window is closed then too. It
+    ''' runs its own message loop: a dialog would be modal to the main form too on Mono.
+    ''' </summary>
     Private Sub ShowLoadingForm()
-        frmLoading.ShowDialog()
+        Dim splash As frmLoading = frmLoading
+        Try
+            Application.Run(splash)
+        Finally
+            splash.Dispose()
+        End Try
     End Sub
 
     Private Function InitDecoders(ByVal AudioDeviceName As String) As Boolean
@@ -468,7 +477,9 @@ Partial Public Class MainForm
     Private Sub MainForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         DebugLogger.Tracer()
-
+        ' Mono raises Load again each time the handle is made anew (ShowInTaskbar); the program
+        ' loads once, when the splash thread starts.
+        If Me.thLoad.ThreadState <> Threading.ThreadState.Unstarted Then Exit Sub
 
         AddHandler Application.ThreadException, AddressOf Me.UnhandledExceptionHandler
         Application.VisualStyleState = VisualStyles.VisualStyleState.NoneEnabled
@@ -527,10 +538,12 @@ Partial Public Class MainForm
         Application.VisualStyleState = VisualStyles.VisualStyleState.NoneEnabled
 
 
-        Me.Hide()
-
-        Me.ShowInTaskbar = False
-        Me.WindowState = FormWindowState.Minimized
+        ' Hidden once Load has ended: a window hidden during Load is shown when Load returns.
+        Me.BeginInvoke(New MethodInvoker(Sub()
+                                             Me.Hide()
+                                             Me.ShowInTaskbar = False
+                                             Me.WindowState = FormWindowState.Minimized
+                                         End Sub))
         Me.TrayIcon.Visible = True
         Me.TrayIcon.ContextMenu = Me.IconMenu
         AddHandler Me.TrayIcon.MouseUp, AddressOf Me.TrayIcon_Click
