@@ -14,18 +14,20 @@ Public Class SkypeManagerTests
     End Sub
 
     <Fact>
-    Public Sub AttachesLoadsProfileAndContactsAndFollowsACallAndAChat()
+    Public Sub AttachesLoadsProfileAndContactsFollowsACallAndAChatAndReconnects()
         Dim manager As New SkypeManager
-        Dim contactsLoaded As Boolean = False
+        Dim fills As Integer = 0
+        Dim statuses As New List(Of String)
         Dim seen As New List(Of String)
-        AddHandler manager.skypeContactsLoaded, Sub() contactsLoaded = True
+        AddHandler manager.skypeContactsLoaded, Sub() fills += 1
+        AddHandler manager.skypeAPIConnectionStatus, Sub(status) statuses.Add(status)
         AddHandler manager.skypeIncommingCall, Sub(handle) seen.Add("ringing " & handle)
         AddHandler manager.skypeCallInProgress, Sub(handle) seen.Add("in progress " & handle)
         AddHandler manager.skypeCallEnded, Sub(handle) seen.Add("ended " & handle)
         AddHandler manager.ChatMessageRead, Sub(message) seen.Add("chat " & message.PartnerHandle & ": " & message.Body)
 
         manager.Connect()
-        Assert.True(SkypeStandIn.WaitFor(Function() contactsLoaded))
+        Assert.True(SkypeStandIn.WaitFor(Function() fills = 1))
         Assert.Equal("velvavan.user", manager.Profile.Handle)
         Assert.Equal(1000.0, manager.Profile.PSTNBalance)
         Dim contactHandles As New List(Of String)
@@ -47,6 +49,11 @@ Public Class SkypeManagerTests
         mSkype.Control("CHAT alice.example call me at home")
         Assert.True(SkypeStandIn.WaitFor(Function() seen.Count = 4))
         Assert.Equal({"ringing bob.example", "in progress bob.example", "ended bob.example", "chat alice.example: call me at home"}, seen.ToArray())
+
+        mSkype.Control("LOGOUT")
+        Assert.True(SkypeStandIn.WaitFor(Function() fills = 2))
+        Assert.Equal({"PENDING_AUTHORIZATION", "CONNECTED", "CONNECTION LOST", "PENDING_AUTHORIZATION", "CONNECTED"}, statuses.ToArray())
+        Assert.Equal(4, manager.skypeGetContacts.Length)
     End Sub
 
 End Class
