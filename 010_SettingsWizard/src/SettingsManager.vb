@@ -17,8 +17,8 @@ Public NotInheritable Class SettingsManager
         ReceiveListXml.XmlResolver = Nothing
     End Sub
 
-    Private Const SettingsRelPath As String = "\XMLs\setupsXML.xml"
-    Private Const ReceiveListRelPath As String = "\XMLs\receiveListsXML.xml"
+    Private Shared ReadOnly SettingsRelPath As String = IO.Path.DirectorySeparatorChar & IO.Path.Combine("XMLs", "setupsXML.xml")
+    Private Shared ReadOnly ReceiveListRelPath As String = IO.Path.DirectorySeparatorChar & IO.Path.Combine("XMLs", "receiveListsXML.xml")
 
     Dim mSimPin As String
     Dim mRedirectNumber As String

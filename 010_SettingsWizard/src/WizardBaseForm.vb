@@ -13,7 +13,7 @@ Public Class WizardBaseForm
         Application.Exit()
     End Sub
 
-    Private Sub WizardBaseForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub WizardBaseForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Application.Exit()
     End Sub
 

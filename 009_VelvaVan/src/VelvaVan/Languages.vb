@@ -511,7 +511,7 @@ Module Languages
         setupsXml.SelectSingleNode("/Root/Setups/Language").FirstChild.Value = LanguageID.ToString
         ' The file is rewritten at once, so the chosen language survives a restart even if nothing
         ' else is saved.
-        setupsXml.Save(MyPath & "\XMLs\setupsXML.xml")
+        setupsXml.Save(IO.Path.Combine(MyPath, "XMLs", "setupsXML.xml"))
     End Sub
 
     ' This click handler for menu items (languages) will

@@ -519,7 +519,7 @@ Partial Public Class MainForm
             t.EnableRaisingEvents = True
             ' EnableRaisingEvents must be True or Exited is never raised.
             AddHandler t.Exited, AddressOf OnProcessExit
-            t.StartInfo.FileName = Application.StartupPath() & "\settingswizard.exe"
+            t.StartInfo.FileName = IO.Path.Combine(Application.StartupPath(), "SettingsWizard.exe")
             t.StartInfo.Arguments = "lang=" & Languages.CultureName
             t.StartInfo.ErrorDialog = False
             t.Start()

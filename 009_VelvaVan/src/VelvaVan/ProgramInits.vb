@@ -365,7 +365,7 @@ Public Class ProgramInits
             RawXml &= "</Root>"
 
             receiveListsXml.LoadXml(RawXml)
-            receiveListsXml.Save(MyPath & "\XMLs\receiveListsXML.xml")
+            receiveListsXml.Save(IO.Path.Combine(MyPath, "XMLs", "receiveListsXML.xml"))
         Catch Exp As Exception
             MessageBox.Show(lngErrors.PhoneAddError, lngErrors.ErrorTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
             ResetData()
@@ -399,7 +399,7 @@ Public Class ProgramInits
 
         Try
             forwarListsXml.LoadXml(RawXml)
-            forwarListsXml.Save(MyPath & "\XMLs\forwardListsXML.xml")
+            forwarListsXml.Save(IO.Path.Combine(MyPath, "XMLs", "forwardListsXML.xml"))
         Catch Exp As Exception
             MessageBox.Show(lngErrors.PhoneAddError, lngErrors.ErrorTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -472,7 +472,7 @@ Public Class ProgramInits
 
             ' The file is written only after every element is set. An exception before this point
             ' leaves the in-memory document partly changed but the file untouched.
-            setupsXml.Save(MyPath & "\XMLs\setupsXML.xml")
+            setupsXml.Save(IO.Path.Combine(MyPath, "XMLs", "setupsXML.xml"))
         Catch Exp As Exception
             MessageBox.Show(lngErrors.NoDatabase, lngErrors.ErrorTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
             ResetData()
