@@ -23,7 +23,7 @@ namespace InstallerDLL
 		private const string APP_SUBDIR = @"\Velvavan Mobile";
 
 		// Private variables
-		private string TEMP_PATH = System.Environment.SystemDirectory + @"\Temp\VelvavanM";
+		private string TEMP_PATH = Path.Combine(System.Environment.SystemDirectory, "Temp", "VelvavanM");
 
 		private System.ComponentModel.IContainer components = null;
 

@@ -218,7 +218,18 @@ def listen(port, on_line, is_program):
         threading.Thread(target=serve, args=(connection, on_line, is_program), daemon=True).start()
 
 
+def register_ui_settings():
+    """Skype keeps its UI settings in HKCU\\Software\\Skype\\Phone\\UI (the installer sets
+    APITimeoutDisabled there); Mono keeps that key as this file."""
+    key = os.path.expanduser("~/.mono/registry/CurrentUser/software/skype/phone/ui")
+    if not os.path.exists(os.path.join(key, "values.xml")):
+        os.makedirs(key, exist_ok=True)
+        with open(os.path.join(key, "values.xml"), "w") as values:
+            values.write('<values>\n<value name="APITimeoutDisabled"\ntype="int">0</value>\n</values>\n')
+
+
 if __name__ == "__main__":
+    register_ui_settings()
     read_contacts()
     threading.Thread(target=listen, args=(CONTROL_PORT, control, False), daemon=True).start()
     print("Skype stand-in on 127.0.0.1:%d, control on 127.0.0.1:%d" % (API_PORT, CONTROL_PORT), flush=True)

@@ -1,6 +1,7 @@
 /*
- * Stand-in for the Windows API functions the VB program imports (user32, kernel32, gdi32),
- * mapped with <dllmap> in VelvaVan.exe.config; built by App.vbproj with gcc.
+ * Stand-in for the Windows API functions the VB program and the installer's setup box import
+ * (user32, kernel32, gdi32), mapped with <dllmap> in VelvaVan.exe.config and
+ * InstallAssembly.dll.config; built with gcc by Win32StandIn.targets.
  *
  * Skype's window-message transport: RegisterWindowMessage and SendMessage carry the discover /
  * attach exchange and the WM_COPYDATA texts between the program's window and the Skype stand-in,
@@ -331,6 +332,11 @@ int SendMessageA(int hwnd, int message, int wparam, COPYDATASTRUCT *data)
 
 int SendMessage(int hwnd, int message, int wparam, COPYDATASTRUCT *data) { return SendMessageA(hwnd, message, wparam, data); }
 int SendMessageW(int hwnd, int message, int wparam, COPYDATASTRUCT *data) { return SendMessageA(hwnd, message, wparam, data); }
+
+/* The setup box's window calls (008 SetupBox): there is no taskbar to flash nor system menu. */
+int FlashWindowEx(void *info) { return 0; }
+void *GetSystemMenu(void *hwnd, int revert) { return NULL; }
+int EnableMenuItem(void *menu, int item, int enable) { return -1; }
 
 /* Device notifications (the modem's USB plug, MainForm.6.vb): registered, never raised here. */
 void *RegisterDeviceNotification(void *hwnd, void *filter, int flags) { return (void *)1; }

@@ -129,12 +129,12 @@ namespace InstallAssembly
 
 				// A missing wizard executable is skipped silently. The process is started without
 				// waiting for it to exit.
-				if (File.Exists(ProductPath + @"\" + WizardExe))
+				if (File.Exists(Path.Combine(ProductPath, WizardExe)))
 				{
 					process = new Process();
 					process.EnableRaisingEvents = true;
 					process.StartInfo.WorkingDirectory = ProductPath;
-					process.StartInfo.FileName = ProductPath + @"\" + WizardExe;
+					process.StartInfo.FileName = Path.Combine(ProductPath, WizardExe);
                     process.StartInfo.Arguments = @"lang=" + wizardLanguage;
 					process.StartInfo.ErrorDialog = false;
 					process.Start();
@@ -143,10 +143,24 @@ namespace InstallAssembly
 			catch (Exception) {}
 		}
 
+		/// <summary>
+		/// Mono has no Programs or Startup folder: there the desktop's menu and autostart folders
+		/// (freedesktop.org) stand for them.
+		/// </summary>
+		private static string FolderPath(Environment.SpecialFolder folder)
+		{
+			string path = Environment.GetFolderPath(folder);
+			if (path != String.Empty)
+				return path;
+			if (folder == Environment.SpecialFolder.Startup)
+				return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "autostart");
+			return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "applications");
+		}
+
 		// Remove from StartUp
 		private void RemoveFromStartUp()
 		{
-			string startup = Environment.GetFolderPath(Environment.SpecialFolder.Startup);
+			string startup = FolderPath(Environment.SpecialFolder.Startup);
 			try
 			{
 				if (File.Exists(startup + @"\" + "Velvavan.lnk"))
@@ -169,12 +183,12 @@ namespace InstallAssembly
 				if (File.Exists(desktopPath + @"\" + "Velvavan.lnk"))
 					File.Delete(desktopPath + @"\" + "Velvavan.lnk");
 				iShortcut = wshshell.CreateShortcut(desktopPath + @"\" + "Velvavan.lnk") as IWshRuntimeLibrary.IWshShortcut;
-				iShortcut.TargetPath = customParameters.InstallDir + @"\" + "Velvavan.exe";
+				iShortcut.TargetPath = Path.Combine(customParameters.InstallDir, "Velvavan.exe");
 				// 1 opens the target in a normal window.
 				iShortcut.WindowStyle = 1;
 				iShortcut.Description = "Velvavan " + Application.ProductVersion;
 				iShortcut.WorkingDirectory = customParameters.InstallDir;
-				iShortcut.IconLocation = customParameters.InstallDir + @"\velvavan.ico";
+				iShortcut.IconLocation = Path.Combine(customParameters.InstallDir, "velvavan.ico");
 				iShortcut.Save();
 			}
 			catch {}
@@ -202,7 +216,7 @@ namespace InstallAssembly
 		{
 			IWshRuntimeLibrary.WshShell wshshell;
 			IWshRuntimeLibrary.IWshShortcut iShortcut;
-			object programsPath = Environment.GetFolderPath(Environment.SpecialFolder.Programs);
+			object programsPath = FolderPath(Environment.SpecialFolder.Programs);
             string productNameFolderPath = programsPath + @"\" + Manufacturer;
 
             // This runs outside the try, so a failure here reaches the catch in Install and the
@@ -218,11 +232,11 @@ namespace InstallAssembly
 				if (File.Exists(productNameFolderPath + @"\" + "Velvavan.lnk"))
 					File.Delete(productNameFolderPath + @"\" + "Velvavan.lnk");
 				iShortcut = wshshell.CreateShortcut(productNameFolderPath + @"\" + "Velvavan.lnk") as IWshRuntimeLibrary.IWshShortcut;
-				iShortcut.TargetPath = customParameters.InstallDir + @"\" + "Velvavan.exe";
+				iShortcut.TargetPath = Path.Combine(customParameters.InstallDir, "Velvavan.exe");
 				iShortcut.WindowStyle = 1;
 				iShortcut.Description = "Velvavan " + Application.ProductVersion;
 				iShortcut.WorkingDirectory = customParameters.InstallDir;
-				iShortcut.IconLocation = customParameters.InstallDir + @"\velvavan.ico";
+				iShortcut.IconLocation = Path.Combine(customParameters.InstallDir, "velvavan.ico");
 				iShortcut.Save();
 			}
 			catch {}
@@ -231,7 +245,7 @@ namespace InstallAssembly
 		//Remove StartMenu Icon
 		private void RemoveStartMenuIcon(InstallerCustomParameters customParameters)
 		{
-			object programsPath = Environment.GetFolderPath(Environment.SpecialFolder.Programs);
+			object programsPath = FolderPath(Environment.SpecialFolder.Programs);
             string productNameFolderPath = programsPath + @"\" + Manufacturer;
 
 			if (customParameters.StartMenuIcon == 1)

@@ -191,7 +191,7 @@ Partial Public Class MainForm
                 systemFolder = Environment.GetFolderPath(Environment.SpecialFolder.System)
                 ' Any quotes in the supplied code are removed and the code is quoted again, so
                 ' msiexec /x always receives it as one argument, even if it contains spaces.
-                startInfo = New ProcessStartInfo(systemFolder & "\msiexec.exe", "/x """ & productCode.Replace("""", "") & """")
+                startInfo = New ProcessStartInfo(IO.Path.Combine(systemFolder, "msiexec.exe"), "/x """ & productCode.Replace("""", "") & """")
                 ' Process.Start returns without waiting, so the uninstaller runs on its own after
                 ' this process has ended.
                 Process.Start(startInfo)
