@@ -656,6 +656,8 @@ namespace Velvavan
 				ChangePage(3);
 			if ((e.X>(int)(171*wS)) && (e.X<=(int)(209*wS)) && (e.Y>1) && (e.Y<=(int)(20*hS)))
 				ChangePage(4);
+			// Repainted as the key path does after a page change.
+			this.Invalidate();
 			switch (options.Page)
 			{
 				//Contact page
@@ -904,6 +906,11 @@ namespace Velvavan
 							ChangePage(3);
 						}
 						break;
+					case CallState.CALLSTATE_RINGING:
+						// An offered call is recorded; recTimer shows the keys the caller sent.
+						lbxCallInfo.Items.Add("Incoming call.");
+						RecordWav();
+						break;
 					case CallState.CALLSTATE_CONNECTED:
 						if (callDir == CallDirection.CALLDIRECTION_OUTGOING)
 						{
@@ -959,6 +966,7 @@ namespace Velvavan
 			//To Analyze
 			callerID = callRecord.GetDTMFBuffer();
 			callRecord.Save(Constants.PATH+"call.wav");
+			lbxCallInfo.Items.Add("Caller keys: "+callerID);
 			this.Refresh();
 		}
 		/// <summary>
@@ -1030,7 +1038,7 @@ namespace Velvavan
 						if (c != null)
 						{
 							// Caller is what CallingContact resolves when the call connects.
-							contacts.Caller = c.ID;
+							contacts.Caller = contacts.Data.IndexOf(c);
 							MakeCall();
 						}
 					}
@@ -1072,6 +1080,8 @@ namespace Velvavan
 			this.SendToBack();
 			form2 = new Form2(wS, hS);
 			form2.edit = edit;
+			// A form becomes a child of Form1 only as a control that is no top-level window.
+			form2.TopLevel = false;
 			form2.Parent = this;
 			form2.Location = new Point(0,0);
 			form2.Show();
@@ -1091,8 +1101,10 @@ namespace Velvavan
 				{
 					if (contacts.SelectedContact() != null)
 					{
-						// Caller records the contact to reach once connected.
-						contacts.Caller = contacts.Selection;
+						// Caller records the contact to reach once connected; from the history page
+						// CallClick has set it already.
+						if (options.Page == 0)
+							contacts.Caller = contacts.Selection;
 						// Clearing OutNumber sends the connected handler down the quick-dial
 						// branch.
 						options.OutNumber = "";
@@ -1351,6 +1363,8 @@ namespace Velvavan
 		{
 			this.SendToBack();
 			form3 = new Form3(wS, hS);
+			// A form becomes a child of Form1 only as a control that is no top-level window.
+			form3.TopLevel = false;
 			form3.Parent = this;
 			form3.Location = new Point(0,0);
 			form3.Show();
@@ -1360,6 +1374,8 @@ namespace Velvavan
 		{
 			this.SendToBack();
 			form4 = new Form4(wS, hS);
+			// A form becomes a child of Form1 only as a control that is no top-level window.
+			form4.TopLevel = false;
 			form4.Parent = this;
 			form4.Location = new Point(0,0);
 			form4.Show();
