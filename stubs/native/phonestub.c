@@ -85,21 +85,48 @@ static int take(const char *name, char *content, size_t size)
     return 1;
 }
 
+/* Calls into the program run on threads of their own that end there: a thread that has called
+ * into Mono stays one of its threads, which Mono waits for at exit. */
+static void *offer_call(void *unused)
+{
+    call_state(LINECALLSTATE_OFFERING);
+    return NULL;
+}
+
+static void *hang_up(void *unused)
+{
+    call_state(LINECALLSTATE_DISCONNECTED);
+    return NULL;
+}
+
+static void *press_keys(void *keys)
+{
+    for (char *line = strtok(keys, "\n"); line; line = strtok(NULL, "\n")) {
+        KEYBOARD_INFO key = { atoi(line), 0, 0, 0, NULL };
+        keyboard_hook(0, 0x100, &key);
+    }
+    free(keys);
+    return NULL;
+}
+
+static void run_apart(void *(*work)(void *), void *argument)
+{
+    pthread_t thread;
+    pthread_create(&thread, NULL, work, argument);
+    pthread_detach(thread);
+}
+
 static void *watch_tries(void *unused)
 {
     char keys[256];
     for (;;) {
         usleep(200000);
         if (take("ring", NULL, 0))
-            call_state(LINECALLSTATE_OFFERING);
+            run_apart(offer_call, NULL);
         if (take("hangup", NULL, 0))
-            call_state(LINECALLSTATE_DISCONNECTED);
-        if (keyboard_hook && take("keys", keys, sizeof keys)) {
-            for (char *line = strtok(keys, "\n"); line; line = strtok(NULL, "\n")) {
-                KEYBOARD_INFO key = { atoi(line), 0, 0, 0, NULL };
-                keyboard_hook(0, 0x100, &key);
-            }
-        }
+            run_apart(hang_up, NULL);
+        if (keyboard_hook && take("keys", keys, sizeof keys))
+            run_apart(press_keys, strdup(keys));
     }
     return NULL;
 }

@@ -1,0 +1,60 @@
+using System;
+using System.IO;
+using System.Reflection;
+using System.Windows.Forms;
+using Xunit;
+
+namespace CSharpTests
+{
+	/// <summary>
+	/// The phone dialer's Form1 on the native phone stand-in.
+	/// </summary>
+	public class DialerTests
+	{
+		private static object Field(object owner, string name)
+		{
+			return owner.GetType().GetField(name, BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.Public).GetValue(owner);
+		}
+
+		private static bool WaitFor(Func<bool> condition)
+		{
+			DateTime until = DateTime.Now.AddSeconds(10);
+			while (!condition() && DateTime.Now < until)
+			{
+				Application.DoEvents();
+				System.Threading.Thread.Sleep(20);
+			}
+			return condition();
+		}
+
+		[Fact]
+		public void DialsTheNumberThroughTheGatewayAndRecordsTheKeysOfAnIncomingCall()
+		{
+			string phone = Path.Combine(Path.GetTempPath(), "phone-" + Guid.NewGuid());
+			string log = Path.Combine(phone, "phone.log");
+			string wav = Path.Combine(phone, "line.wav");
+			Environment.SetEnvironmentVariable("VELVAVAN_PHONE_DIR", phone);
+			Environment.SetEnvironmentVariable("VELVAVAN_PHONE_WAVEIN", wav);
+			Velvavan.Form1 dialer = new Velvavan.Form1();
+			dialer.Show();
+			dialer.phones.Data.Clear();
+			dialer.phones.Add("+359700100", (byte) Velvavan.Phone.PhoneType.PHONETYPE_OUTGOING);
+			ListBox callLog = (ListBox) Field(dialer, "lbxCallInfo");
+
+			// The dial pad's call: the gateway's number is dialed, the number follows as DTMF.
+			typeof(Velvavan.Form1).GetMethod("MakeCall", BindingFlags.Instance | BindingFlags.NonPublic, null, new[] { typeof(string) }, null).Invoke(dialer, new object[] { "+4412" });
+			Assert.True(WaitFor(() => File.Exists(log) && File.ReadAllText(log).Contains("DTMF")));
+			Assert.Equal(new[] { "DIAL +359700100", "CONNECTED", "DTMF *004412#" }, File.ReadAllLines(log));
+			Assert.True(WaitFor(() => callLog.Items.Contains("DTMF sent: *004412#")));
+			File.WriteAllText(Path.Combine(phone, "hangup"), "");
+			Assert.True(WaitFor(() => callLog.Items.Contains("Disconnected.")));
+
+			// An offered call is recorded and the caller's keys come out in the call log.
+			Tones.WriteDTMF(wav, "4#", 8000);
+			File.WriteAllText(Path.Combine(phone, "ring"), "");
+			Assert.True(WaitFor(() => callLog.Items.Contains("Incoming call.")));
+			Assert.True(WaitFor(() => callLog.Items.Contains("Caller keys: 4#")));
+			dialer.Dispose();
+		}
+	}
+}
