@@ -17,6 +17,7 @@
  */
 #define _GNU_SOURCE
 #include <X11/Xlib.h>
+#include <X11/Xutil.h>
 #include <arpa/inet.h>
 #include <dlfcn.h>
 #include <errno.h>
@@ -332,6 +333,58 @@ int SendMessageA(int hwnd, int message, int wparam, COPYDATASTRUCT *data)
 
 int SendMessage(int hwnd, int message, int wparam, COPYDATASTRUCT *data) { return SendMessageA(hwnd, message, wparam, data); }
 int SendMessageW(int hwnd, int message, int wparam, COPYDATASTRUCT *data) { return SendMessageA(hwnd, message, wparam, data); }
+
+/* The about screen's layered window (frmAbout.SetBitmap): the bitmap Mono's GetHbitmap gives is a
+ * libgdiplus bitmap; UpdateLayeredWindow draws the one selected into the source DC onto the
+ * window, as the layered window shows it. */
+typedef struct { void *selected; } MEMORY_DC;
+typedef struct { int x, y; } POINT;
+typedef struct { int cx, cy; } SIZE;
+typedef int (*get_pixel_t)(void *bitmap, int x, int y, unsigned int *argb);
+typedef int (*dispose_image_t)(void *image);
+
+static void *gdiplus(const char *name)
+{
+    static void *library;
+    if (!library)
+        library = dlopen("libgdiplus.so.0", RTLD_NOW);
+    return library ? dlsym(library, name) : NULL;
+}
+
+void *GetDC(void *hwnd) { return (void *)1; }
+int ReleaseDC(void *hwnd, void *dc) { return 1; }
+void *CreateCompatibleDC(void *dc) { return calloc(1, sizeof(MEMORY_DC)); }
+int DeleteDC(void *dc) { free(dc); return 1; }
+
+void *SelectObject(void *dc, void *object)
+{
+    void *previous = ((MEMORY_DC *)dc)->selected;
+    ((MEMORY_DC *)dc)->selected = object;
+    return previous;
+}
+
+int DeleteObject(void *object)
+{
+    dispose_image_t dispose = (dispose_image_t)gdiplus("GdipDisposeImage");
+    return object && dispose && dispose(object) == 0;
+}
+
+int UpdateLayeredWindow(long hwnd, void *dst_dc, POINT *dst, SIZE *size, MEMORY_DC *src_dc, POINT *src, int key, void *blend, int flags)
+{
+    get_pixel_t get_pixel = (get_pixel_t)gdiplus("GdipBitmapGetPixel");
+    Display *display = XOpenDisplay(NULL);
+    if (!display || !get_pixel || !src_dc || !src_dc->selected || !size)
+        return 0;
+    unsigned int *pixels = malloc((size_t)size->cx * size->cy * 4);
+    for (int y = 0; y < size->cy; y++)
+        for (int x = 0; x < size->cx; x++)
+            get_pixel(src_dc->selected, x, y, &pixels[y * size->cx + x]);
+    XImage *image = XCreateImage(display, DefaultVisual(display, DefaultScreen(display)), 24, ZPixmap, 0, (char *)pixels, size->cx, size->cy, 32, 0);
+    XPutImage(display, (Window)hwnd, DefaultGC(display, DefaultScreen(display)), image, 0, 0, 0, 0, size->cx, size->cy);
+    XDestroyImage(image);
+    XCloseDisplay(display);
+    return 1;
+}
 
 /* The setup box's window calls (008 SetupBox): there is no taskbar to flash nor system menu. */
 int FlashWindowEx(void *info) { return 0; }
