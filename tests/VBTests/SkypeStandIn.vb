@@ -13,10 +13,7 @@ Public Class SkypeStandIn
     Private mControlPort As Integer
 
     Public Sub New()
-        Dim top As String = Path.GetDirectoryName(GetType(SkypeStandIn).Assembly.Location)
-        Do Until Directory.Exists(Path.Combine(top, "stubs"))
-            top = Path.GetDirectoryName(top.TrimEnd(Path.DirectorySeparatorChar))
-        Loop
+        Dim top As String = Checkout.Top()
         Dim apiPort As Integer = FreePort()
         mControlPort = FreePort()
         Environment.SetEnvironmentVariable("VELVAVAN_SKYPE_PORT", apiPort.ToString())

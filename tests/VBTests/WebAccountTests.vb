@@ -15,10 +15,7 @@ Public Class WebAccountTests
 
     <Fact>
     Public Sub SettingsGoUpAndComeBackAndTheLicenceIsRefused()
-        Dim top As String = Path.GetDirectoryName(GetType(WebAccountTests).Assembly.Location)
-        Do Until Directory.Exists(Path.Combine(top, "stubs"))
-            top = Path.GetDirectoryName(top)
-        Loop
+        Dim top As String = Checkout.Top()
         Dim port As Integer = New Random().Next(20000, 30000)
         Dim start As New ProcessStartInfo("mono", """" & Path.Combine(top, "stubs", "WebServices", "bin", "Debug", "net48", "WebServices.exe") & """ " & port)
         start.UseShellExecute = False
