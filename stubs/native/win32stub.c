@@ -1,6 +1,6 @@
 /*
  * Stand-in for the Windows API functions the VB program and the installer's setup box import
- * (user32, kernel32, gdi32), mapped with <dllmap> in VelvaVan.exe.config and
+ * (user32, kernel32, gdi32, winmm), mapped with <dllmap> in VelvaVan.exe.config and
  * InstallAssembly.dll.config; built with gcc by Win32StandIn.targets.
  *
  * Skype's window-message transport: RegisterWindowMessage and SendMessage carry the discover /
@@ -391,7 +391,180 @@ int FlashWindowEx(void *info) { return 0; }
 void *GetSystemMenu(void *hwnd, int revert) { return NULL; }
 int EnableMenuItem(void *menu, int item, int enable) { return -1; }
 
-/* Device notifications (the modem's USB plug, MainForm.6.vb): registered, never raised here. */
-void *RegisterDeviceNotification(void *hwnd, void *filter, int flags) { return (void *)1; }
-int UnregisterDeviceNotification(void *handle) { return 1; }
+/* Device notifications (DeviceMonitor, MainForm.6.vb): the modem is the port the modem stand-in
+ * makes, $VELVAVAN_MODEM_PORT. Its coming and going is posted to each registered window as
+ * WM_DEVICECHANGE, arrival or removal, as Windows tells of a USB device. */
+#define WM_DEVICECHANGE 0x219
+#define DBT_DEVICEARRIVAL 0x8000
+#define DBT_DEVICEREMOVECOMPLETE 0x8004
+
+#define MAX_DEVICE_WINDOWS 16
+
+static long device_windows[MAX_DEVICE_WINDOWS];
+
+static void *watch_device(void *argument)
+{
+    const char *port = argument;
+    Display *display = XOpenDisplay(NULL);
+    if (!display)
+        return NULL;
+    Atom post_atom = XInternAtom(display, "_SWF_PostMessageAtom", False);
+    int present = access(port, F_OK) == 0;
+    for (;;) {
+        usleep(500 * 1000);
+        if ((access(port, F_OK) == 0) != present) {
+            present = !present;
+            for (int i = 0; i < MAX_DEVICE_WINDOWS; i++)
+                if (device_windows[i])
+                    post_message(display, post_atom, device_windows[i], WM_DEVICECHANGE, present ? DBT_DEVICEARRIVAL : DBT_DEVICEREMOVECOMPLETE, 0);
+        }
+    }
+    return NULL;
+}
+
+void *RegisterDeviceNotification(void *hwnd, void *filter, int flags)
+{
+    static int watching;
+    const char *port = getenv("VELVAVAN_MODEM_PORT");
+    pthread_t watcher;
+    int slot;
+    for (slot = 0; slot < MAX_DEVICE_WINDOWS && device_windows[slot]; slot++)
+        ;
+    if (slot == MAX_DEVICE_WINDOWS)
+        return NULL;
+    device_windows[slot] = (long)hwnd;
+    if (port && !watching) {
+        watching = 1;
+        pthread_create(&watcher, NULL, watch_device, (void *)port);
+        pthread_detach(watcher);
+    }
+    return (void *)(long)(slot + 1);
+}
+
+int UnregisterDeviceNotification(void *handle)
+{
+    long slot = (long)handle - 1;
+    if (slot < 0 || slot >= MAX_DEVICE_WINDOWS)
+        return 0;
+    device_windows[slot] = 0;
+    return 1;
+}
+
 int CloseHandle(void *handle) { return 1; }
+
+/* The winmm mixer (Sound.vb): one mixer per capture device of the wave control stand-in
+ * ($VELVAVAN_WAVEIN_DEVICES, "C-Media USB Headphone Set" when unset), mixer n for device n. Each
+ * has the speakers and the wave-in destinations, the wave-in fed by a line and a microphone
+ * source, and every line a volume and a mute control; what is set is written to stderr. The
+ * structures are winmm's, 4-byte packed, as Sound.vb lays them out. */
+#define MMSYSERR_NOERROR 0
+#define MMSYSERR_BADDEVICEID 2
+#define MMSYSERR_INVALHANDLE 5
+#define MIXERR_INVALLINE 1024
+#define MIXERR_INVALCONTROL 1025
+#define MIXER_GETLINEINFOF_SOURCE 1
+#define MIXER_GETLINEINFOF_COMPONENTTYPE 3
+#define CONTROLTYPE_VOLUME 0x50030001
+#define CONTROLTYPE_MUTE 0x20010002
+#define MAX_MIXERS 8
+#define LINE_COUNT 4
+
+#pragma pack(push, 4)
+typedef struct {
+    int cbStruct, dwDestination, dwSource, dwLineID, fdwLine, dwUser, dwComponentType, cChannels, cConnections, cControls;
+    char szShortName[16], szName[64];
+    struct { unsigned int dwType, dwDeviceID; unsigned short wMid, wPid; unsigned int vDriverVersion; char szPname[32]; } Target;
+} MIXERLINE;
+typedef struct { int cbStruct, dwLineID, dwControl, cControls, cbmxctrl; void *pamxctrl; } MIXERLINECONTROLS;
+typedef struct {
+    int cbStruct, dwControlID, dwControlType, fdwControl, cMultipleItems;
+    char szShortName[16], szName[64];
+    int lMinimum, lMaximum, reserved[11];
+} MIXERCONTROL;
+typedef struct { int cbStruct, dwControlID, cChannels, item, cbDetails; int *paDetails; } MIXERCONTROLDETAILS;
+#pragma pack(pop)
+
+/* line: component type, destination, source (-1 for a destination), name */
+static const struct { int type, destination, source; const char *name; } lines[LINE_COUNT] = {
+    { 4, 0, -1, "Speakers" }, { 7, 1, -1, "Wave In" }, { 0x1002, 1, 0, "Line" }, { 0x1003, 1, 1, "Microphone" },
+};
+
+static int mixer_name(int mixer, char *name)
+{
+    const char *devices = getenv("VELVAVAN_WAVEIN_DEVICES");
+    char list[256];
+    char *device, *rest;
+    snprintf(list, sizeof list, "%s", devices ? devices : "C-Media USB Headphone Set");
+    for (device = strtok_r(list, "|", &rest); device && mixer > 0; mixer--)
+        device = strtok_r(NULL, "|", &rest);
+    if (!device || mixer < 0)
+        return 0;
+    snprintf(name, 32, "%s", device);
+    return 1;
+}
+
+int mixerOpen(int *mixer, unsigned int id, int callback, int instance, int flags)
+{
+    char name[32];
+    if (id >= MAX_MIXERS || !mixer_name((int)id, name))
+        return MMSYSERR_BADDEVICEID;
+    *mixer = (int)id;
+    return MMSYSERR_NOERROR;
+}
+
+int mixerGetLineInfoA(int mixer, MIXERLINE *line, int flags)
+{
+    char name[32];
+    int found;
+    if (mixer < 0 || mixer >= MAX_MIXERS || !mixer_name(mixer, name))
+        return MMSYSERR_INVALHANDLE;
+    for (found = 0; found < LINE_COUNT; found++)
+        if ((flags & 0xF) == MIXER_GETLINEINFOF_SOURCE ? lines[found].destination == line->dwDestination && lines[found].source == line->dwSource
+                                                        : lines[found].type == line->dwComponentType)
+            break;
+    if (found == LINE_COUNT || ((flags & 0xF) != MIXER_GETLINEINFOF_SOURCE && (flags & 0xF) != MIXER_GETLINEINFOF_COMPONENTTYPE))
+        return MIXERR_INVALLINE;
+    line->dwDestination = lines[found].destination;
+    line->dwSource = lines[found].source < 0 ? 0 : lines[found].source;
+    line->dwLineID = found;
+    line->fdwLine = 1;
+    line->dwComponentType = lines[found].type;
+    line->cChannels = 1;
+    line->cConnections = lines[found].type == 7 ? 2 : 0;
+    line->cControls = 2;
+    snprintf(line->szShortName, sizeof line->szShortName, "%s", lines[found].name);
+    snprintf(line->szName, sizeof line->szName, "%s", lines[found].name);
+    memset(&line->Target, 0, sizeof line->Target);
+    line->Target.dwDeviceID = (unsigned int)mixer;
+    snprintf(line->Target.szPname, sizeof line->Target.szPname, "%s", name);
+    return MMSYSERR_NOERROR;
+}
+
+int mixerGetLineControlsA(int mixer, MIXERLINECONTROLS *controls, int flags)
+{
+    MIXERCONTROL *control = controls->pamxctrl;
+    int mute = controls->dwControl == CONTROLTYPE_MUTE;
+    if (mixer < 0 || mixer >= MAX_MIXERS)
+        return MMSYSERR_INVALHANDLE;
+    if (controls->dwLineID < 0 || controls->dwLineID >= LINE_COUNT)
+        return MIXERR_INVALLINE;
+    if (!mute && controls->dwControl != CONTROLTYPE_VOLUME)
+        return MIXERR_INVALCONTROL;
+    memset(control, 0, sizeof *control);
+    control->cbStruct = sizeof *control;
+    control->dwControlID = controls->dwLineID * 2 + mute;
+    control->dwControlType = controls->dwControl;
+    snprintf(control->szShortName, sizeof control->szShortName, "%s", mute ? "Mute" : "Volume");
+    snprintf(control->szName, sizeof control->szName, "%s %s", lines[controls->dwLineID].name, mute ? "Mute" : "Volume");
+    control->lMaximum = mute ? 1 : 65535;
+    return MMSYSERR_NOERROR;
+}
+
+int mixerSetControlDetails(int mixer, MIXERCONTROLDETAILS *details, int flags)
+{
+    char name[32];
+    if (mixer < 0 || mixer >= MAX_MIXERS || !mixer_name(mixer, name) || details->dwControlID < 0 || details->dwControlID >= LINE_COUNT * 2)
+        return MMSYSERR_INVALHANDLE;
+    fprintf(stderr, "mixer %s: %s %s = %d\n", name, lines[details->dwControlID / 2].name, details->dwControlID % 2 ? "Mute" : "Volume", details->paDetails[0]);
+    return MMSYSERR_NOERROR;
+}

@@ -27,7 +27,7 @@ Public Class SkypeManagerTests
         AddHandler manager.ChatMessageRead, Sub(message) seen.Add("chat " & message.PartnerHandle & ": " & message.Body)
 
         manager.Connect()
-        Assert.True(SkypeStandIn.WaitFor(Function() fills = 1))
+        Assert.True(StandIn.WaitFor(Function() fills = 1))
         Assert.Equal("velvavan.user", manager.Profile.Handle)
         Assert.Equal(1000.0, manager.Profile.PSTNBalance)
         Dim contactHandles As New List(Of String)
@@ -37,21 +37,21 @@ Public Class SkypeManagerTests
         Assert.Equal({"alice.example=101", "bob.example=102", "carol.example=103", "echo123=104"}, contactHandles.ToArray())
 
         mSkype.Control("RING bob.example")
-        Assert.True(SkypeStandIn.WaitFor(Function() seen.Count = 1))
+        Assert.True(StandIn.WaitFor(Function() seen.Count = 1))
         mSkype.Control("ANSWER bob.example")
-        Assert.True(SkypeStandIn.WaitFor(Function() seen.Count = 2))
+        Assert.True(StandIn.WaitFor(Function() seen.Count = 2))
         Assert.Equal(1, manager.skypeGetActiveCallsNumber)
         Assert.Equal("bob.example", manager("bob.example").PartnerHandle)
         mSkype.Control("HANGUP bob.example")
-        Assert.True(SkypeStandIn.WaitFor(Function() seen.Count = 3))
+        Assert.True(StandIn.WaitFor(Function() seen.Count = 3))
         Assert.Equal(-1, manager("bob.example").Id)
 
         mSkype.Control("CHAT alice.example call me at home")
-        Assert.True(SkypeStandIn.WaitFor(Function() seen.Count = 4))
+        Assert.True(StandIn.WaitFor(Function() seen.Count = 4))
         Assert.Equal({"ringing bob.example", "in progress bob.example", "ended bob.example", "chat alice.example: call me at home"}, seen.ToArray())
 
         mSkype.Control("LOGOUT")
-        Assert.True(SkypeStandIn.WaitFor(Function() fills = 2))
+        Assert.True(StandIn.WaitFor(Function() fills = 2))
         Assert.Equal({"PENDING_AUTHORIZATION", "CONNECTED", "CONNECTION LOST", "PENDING_AUTHORIZATION", "CONNECTED"}, statuses.ToArray())
         Assert.Equal(4, manager.skypeGetContacts.Length)
     End Sub

@@ -266,7 +266,7 @@ Partial Public Class MainForm
         mModem.MakeACall(PhoneNumber)
         SetGSMPictureInProgress()
         Call HeadSet_Inactive()
-        txtBoxLog.AppendText(Date.Now & vbTab & "Skype CALL to: " & MyInits.Setups.RedirectNumber & vbNewLine)
+        txtBoxLog.AppendText(Date.Now & vbTab & "Skype CALL to: " & PhoneNumber & vbNewLine)
     End Sub
     Private Sub ModemAutoRestartTimer_Tick() Handles ModemAutoRestartTimer.MinutesTick
         ModemAutoRestartTimer.StopTimer()

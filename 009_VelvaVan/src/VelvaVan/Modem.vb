@@ -657,6 +657,8 @@ Public Class Modem
 
     Sub EnterPUK(ByVal PUK As String, ByVal PIN As String)
         mPortManager.SendCommand("AT+CPIN=" & PUK & "," & PIN)
+        Thread.Sleep(200)
+        RequestForPIN()
     End Sub
 
     Sub MakeACall(ByVal Number As String)

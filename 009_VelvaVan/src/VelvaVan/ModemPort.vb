@@ -70,6 +70,20 @@ Public Class ModemPort
     Private ModemData As New System.Text.StringBuilder
     Private Context As System.Threading.SynchronizationContext
 
+    ''' <summary>
+    ''' Mono never raises SerialPort.DataReceived, so there the open port is polled and what it
+    ''' holds goes to the same handler, one poll at a time.
+    ''' </summary>
+    Private PollTimer As System.Threading.Timer
+    Private Shared ReadOnly OnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+    Private Sub PollPort(ByVal state As Object)
+        Dim timer As System.Threading.Timer = CType(state, System.Threading.Timer)
+        Try
+            If _serialPort.IsOpen AndAlso _serialPort.BytesToRead > 0 Then SerialDataReceived(_serialPort, Nothing)
+            timer.Change(50, System.Threading.Timeout.Infinite)
+        Catch ex As Exception
+        End Try
+    End Sub
 
     'COMPortResponse Event
     Public Event COMPortResponse(ByVal Sender As Object, ByVal e As COMPortResponseEventArgs)
@@ -368,6 +382,11 @@ Public Class ModemPort
 
             AddHandler _serialPort.DataReceived, AddressOf SerialDataReceived
             AddHandler _serialPort.ErrorReceived, AddressOf SerialErrorReceived
+            If OnMono Then
+                If PollTimer IsNot Nothing Then PollTimer.Dispose()
+                PollTimer = New System.Threading.Timer(AddressOf PollPort)
+                PollTimer.Change(50, System.Threading.Timeout.Infinite)
+            End If
 
         Catch ex As Exception
 
@@ -389,6 +408,7 @@ Public Class ModemPort
 
     Public Sub COMPortClose()
 
+        If PollTimer IsNot Nothing Then PollTimer.Dispose() : PollTimer = Nothing
         If _serialPort IsNot Nothing Then
 
             'Remove our data and error event handlers.

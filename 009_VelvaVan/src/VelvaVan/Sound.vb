@@ -134,118 +134,82 @@ Public Class Sound
 #Region " Private User Defined Types "
 
     ''' <summary>
-    ''' The explicit offsets assume 4-byte handles and pointers, so these layouts match winmm only
-    ''' in a 32-bit process.
+    ''' Laid out in order as winmm's are, on 4-byte packing, so they marshal the same in a 32-bit
+    ''' and a 64-bit process.
     ''' </summary>
-    <StructLayout(LayoutKind.Explicit, CharSet:=CharSet.Ansi)> _
+    <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Ansi, Pack:=4)> _
     Private Structure MIXERCONTROLDETAILS
-        <FieldOffset(0)> _
         Public cbStruct As Integer          '/* size in Byte of MIXERCONTROLDETAILS */
-        <FieldOffset(4)> _
         Public dwControlID As Integer       '/* control id to get/set details on */
-        <FieldOffset(8)> _
         Public cChannels As Integer         '/* number of channels in paDetails array */
-        <FieldOffset(12)> _
         Public item As Integer
-        <FieldOffset(16)> _
         Public cbDetails As Integer            '/* size of _one_ details_XX struct */
-        <FieldOffset(20)> _
         Public paDetails As IntPtr            '/* pointer to array of details_XX structs */
     End Structure
 
-    <StructLayout(LayoutKind.Explicit, CharSet:=CharSet.Ansi)> _
+    <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Ansi, Pack:=4)> _
     Private Structure MIXERCONTROLDETAILS_UNSIGNED
-        <FieldOffset(0)> _
         Public dwValue As Integer   '/* value of the control */
     End Structure
 
-    <StructLayout(LayoutKind.Explicit, CharSet:=CharSet.Ansi)> _
+    <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Ansi, Pack:=4)> _
     Private Structure MIXERLINECONTROLS
-        <FieldOffset(0)> _
         Public cbStruct As Integer         '/* size in Byte of MIXERLINECONTROLS */
-        <FieldOffset(4)> _
         Public dwLineID As Integer         '/* line id (from MIXERLINE.dwLineID) */
-        <FieldOffset(8)> _
         Public dwControl As Integer        '/* MIXER_GETLINECONTROLSONE_XX */
-        <FieldOffset(12)> _
         Public cControls As Integer        '/* count of controls pmxctrl points to */
-        <FieldOffset(16)> _
         Public cbmxctrl As Integer         '/* size in Byte of _one_ MIXERCONTROL */
-        <FieldOffset(20)> _
         Public pamxctrl As IntPtr            '/* pointer to first MIXERCONTROL array */
     End Structure
 
-    <StructLayout(LayoutKind.Explicit, CharSet:=CharSet.Ansi)> _
+    <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Ansi, Pack:=4)> _
     Private Structure MIXERLINE
-        <FieldOffset(0)> _
         Public cbStruct As Integer              '/* size of MIXERLINE structure */
-        <FieldOffset(4)> _
         Public dwDestination As Integer         '/* zero based destination index */
-        <FieldOffset(8)> _
         Public dwSource As Integer              '/* zero based source index (if source) */
-        <FieldOffset(12)> _
         Public dwLineID As Integer              '/* unique line id for mixer device */
-        <FieldOffset(16)> _
         Public fdwLine As Integer               '/* state/information about line */
-        <FieldOffset(20)> _
         Public dwUser As Integer                '/* driver specific information */
-        <FieldOffset(24)> _
         Public dwComponentType As Integer       '/* component type line connects to */
-        <FieldOffset(28)> _
         Public cChannels As Integer             '/* number of channels line supports */
-        <FieldOffset(32)> _
         Public cConnections As Integer          '/* number of connections (possible) */
-        <FieldOffset(36)> _
         Public cControls As Integer             '/* number of controls at this line */
-        <FieldOffset(40), MarshalAs(UnmanagedType.ByValTStr, SizeConst:=MIXER_SHORT_NAME_CHARS)> _
+        <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=MIXER_SHORT_NAME_CHARS)> _
         Public szShortName As String               '/* shortr name of the line */
-        <FieldOffset(56), MarshalAs(UnmanagedType.ByValTStr, SizeConst:=MIXER_LONG_NAME_CHARS)> _
+        <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=MIXER_LONG_NAME_CHARS)> _
         Public szName As String                    '/* Full name of the line */
-        <FieldOffset(72)> _
         Public Target As MIXERLINETARGET        '/* target information */
     End Structure
 
-    <StructLayout(LayoutKind.Explicit, CharSet:=CharSet.Ansi)> _
+    <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Ansi, Pack:=4)> _
     Private Structure MIXERLINETARGET
-        <FieldOffset(0)> _
         Public dwType As UInteger
-        <FieldOffset(4)> _
         Public dwDeviceID As UInteger
-        <FieldOffset(8)> _
         Public wMid As UShort
-        <FieldOffset(10)> _
         Public wPid As UShort
-        <FieldOffset(12)> _
         Public vDriverVersion As UInteger
-        <FieldOffset(16), MarshalAs(UnmanagedType.ByValTStr, SizeConst:=MAXPNAMELEN)> _
+        <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=MAXPNAMELEN)> _
         Public szPname As String
     End Structure
 
-    <StructLayout(LayoutKind.Explicit, CharSet:=CharSet.Ansi)> _
+    <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Ansi, Pack:=4)> _
     Private Structure MIXERCONTROL
-        <FieldOffset(0)> _
         Public cbStruct As Integer       '/* size of MIXERCONTROL */
-        <FieldOffset(4)> _
         Public dwControlID As Integer    '/* unique control id for mixer device */
-        <FieldOffset(8)> _
         Public dwControlType As Integer  '/* MIXERCONTROL_CONTROLTYPE_XXX */
-        <FieldOffset(12)> _
         Public fdwControl As Integer     '/* MIXERCONTROL_CONTROLF_XXX */
-        <FieldOffset(16)> _
         Public cMultipleItems As Integer 'if MIXERCONTROL_CONTROLF_MULTIPLE set */
-        <FieldOffset(20), MarshalAs(UnmanagedType.ByValTStr, SizeConst:=MIXER_SHORT_NAME_CHARS)> _
+        <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=MIXER_SHORT_NAME_CHARS)> _
         Public szShortName As String        '/* short name of control */
-        <FieldOffset(36), MarshalAs(UnmanagedType.ByValTStr, SizeConst:=MIXER_LONG_NAME_CHARS)> _
+        <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=MIXER_LONG_NAME_CHARS)> _
         Public szName As String             '/* Full name of control */
         ''' <summary>
         ''' The bounds follow the two names: 20 + 16 + 64 = 100, since Ansi strings take one byte
         ''' per character.
         ''' </summary>
-        <FieldOffset(100)> _
         Public lMinimum As Integer          '/* Min value */
-        <FieldOffset(104)> _
         Public lMaximum As Integer          '/* Max value */
-        <FieldOffset(108), MarshalAs(UnmanagedType.ByValArray, SizeConst:=10 + 1)> _
+        <MarshalAs(UnmanagedType.ByValArray, SizeConst:=10 + 1)> _
         Public reserved As Integer() '/* reserved structure space */
     End Structure
 
