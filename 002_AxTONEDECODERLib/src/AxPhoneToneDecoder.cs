@@ -585,8 +585,9 @@ namespace AxTONEDECODERLib
 		}
 
 		/// <summary>
-		/// Mono's AxHost throws from SetVisibleCore and CreateHandle; off Windows the control
-		/// has no window of its own, so both are skipped there.
+		/// Mono's AxHost throws from SetVisibleCore, CreateHandle and ProcessMnemonic (a key
+		/// pressed in the form); off Windows the control has no window of its own, so they are
+		/// skipped there.
 		/// </summary>
 		protected override void SetVisibleCore(bool value)
 		{
@@ -602,6 +603,11 @@ namespace AxTONEDECODERLib
 			{
 				base.CreateHandle();
 			}
+		}
+
+		protected override bool ProcessMnemonic(char charCode)
+		{
+			return OnWindows && base.ProcessMnemonic(charCode);
 		}
 	}
 }

@@ -1220,8 +1220,9 @@ namespace AxWAVEEXCONTROLLib
 		}
 
 		/// <summary>
-		/// Mono's AxHost throws from SetVisibleCore and CreateHandle; off Windows the control
-		/// has no window of its own, so both are skipped there.
+		/// Mono's AxHost throws from SetVisibleCore, CreateHandle and ProcessMnemonic (a key
+		/// pressed in the form); off Windows the control has no window of its own, so they are
+		/// skipped there.
 		/// </summary>
 		protected override void SetVisibleCore(bool value)
 		{
@@ -1237,6 +1238,11 @@ namespace AxWAVEEXCONTROLLib
 			{
 				base.CreateHandle();
 			}
+		}
+
+		protected override bool ProcessMnemonic(char charCode)
+		{
+			return OnWindows && base.ProcessMnemonic(charCode);
 		}
 	}
 }

@@ -4,7 +4,8 @@ program sends through the window-message stand-in (stubs/native), on 127.0.0.1.
 API port ($VELVAVAN_SKYPE_PORT, 27272): a text line per command and reply ("\\", CR and LF
 escaped). "#DISCOVER hwnd" is answered "#ATTACH 1" (pending) and "#ATTACH 0" (success).
 The contacts come from the file $VELVAVAN_SKYPE_CONTACTS (contacts.txt beside this file):
-handle;full name;display name;online status;speed dial.
+handle;full name;display name;online status;speed dial. A call's SET_OUTPUT file is written when
+the call ends (write_call_output).
 
 Control port ($VELVAVAN_SKYPE_CONTROL_PORT, 27273), for tries, a line each:
   RING handle            the contact calls in
@@ -21,6 +22,8 @@ import itertools
 import os
 import socket
 import threading
+import time
+import wave
 
 HERE = os.path.dirname(os.path.abspath(__file__))
 API_PORT = int(os.environ.get("VELVAVAN_SKYPE_PORT", "27272"))
@@ -70,7 +73,29 @@ def set_call_status(number, status):
     calls[number]["STATUS"] = status
     reply("CALL %d STATUS %s" % (number, status))
     if status in ENDED:
+        try:
+            if "OUTPUT" in calls[number]:
+                write_call_output(*calls[number]["OUTPUT"])
+        except (OSError, wave.Error) as error:
+            print("!! " + str(error), flush=True)
         del calls[number]
+
+
+def write_call_output(path, started):
+    """ALTER CALL n SET_OUTPUT FILE="path": what the contact said from then to the end of the call,
+    as a WAV (16 kHz, 16-bit mono). The contact's voice is the WAV $VELVAVAN_SKYPE_CALL_AUDIO of
+    that format, repeated, or silence. Windows paths are taken with either separator."""
+    frames = int((time.time() - started) * 16000)
+    voice = b""
+    if os.environ.get("VELVAVAN_SKYPE_CALL_AUDIO"):
+        with wave.open(os.environ["VELVAVAN_SKYPE_CALL_AUDIO"], "rb") as source:
+            voice = source.readframes(source.getnframes())
+    samples = (voice * (frames * 2 // max(1, len(voice)) + 1))[:frames * 2] if voice else bytes(frames * 2)
+    with wave.open(path.replace("\\", "/"), "wb") as output:
+        output.setnchannels(1)
+        output.setsampwidth(2)
+        output.setframerate(16000)
+        output.writeframes(samples)
 
 
 def call_of(handle):
@@ -140,6 +165,8 @@ def command(line):
             else:
                 reply(line)
         elif upper[:2] == ["ALTER", "CALL"] and len(words) > 3:
+            if upper[3] == "SET_OUTPUT" and int(words[2]) in calls and line.find('FILE="') > 0:
+                calls[int(words[2])]["OUTPUT"] = (line.split('FILE="', 1)[1].rstrip('"'), time.time())
             reply(line)
         elif upper[0] == "MESSAGE" and len(words) > 2:
             number = next(numbers)

@@ -40,7 +40,7 @@ namespace CSharpTests
 		}
 
 		[Fact]
-		public void FormWithHiddenControlsIsCreatedShownAndClosed()
+		public void FormWithHiddenControlsIsCreatedShownTakesAKeyAndIsClosed()
 		{
 			Form form = new Form();
 			var wave = new AxWAVEEXCONTROLLib.AxWaveExCtrl();
@@ -55,6 +55,8 @@ namespace CSharpTests
 			((System.ComponentModel.ISupportInitialize) decoder).EndInit();
 			form.Show();
 			Application.DoEvents();
+			Message escape = Message.Create(form.Handle, 0x102, (IntPtr) 27, IntPtr.Zero);
+			Assert.False(form.PreProcessMessage(ref escape));
 			form.Close();
 			Assert.True(form.IsDisposed);
 			Assert.Equal(1, wave.WaveInNumDevs);

@@ -477,8 +477,8 @@ Partial Public Class MainForm
     Private Sub MainForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         DebugLogger.Tracer()
-        ' Mono raises Load again each time the handle is made anew (ShowInTaskbar); the program
-        ' loads once, when the splash thread starts.
+        ' Mono raises Load again each time the handle is made anew; the program loads once, when
+        ' the splash thread starts.
         If Me.thLoad.ThreadState <> Threading.ThreadState.Unstarted Then Exit Sub
 
         AddHandler Application.ThreadException, AddressOf Me.UnhandledExceptionHandler
@@ -539,9 +539,10 @@ Partial Public Class MainForm
 
 
         ' Hidden once Load has ended: a window hidden during Load is shown when Load returns.
+        ' ShowInTaskbar is left True, as SizeChanged sets it back at once: on Mono each change
+        ' makes the window anew, and the new one shows neither its menus nor, at first, its tabs.
         Me.BeginInvoke(New MethodInvoker(Sub()
                                              Me.Hide()
-                                             Me.ShowInTaskbar = False
                                              Me.WindowState = FormWindowState.Minimized
                                          End Sub))
         Me.TrayIcon.Visible = True
