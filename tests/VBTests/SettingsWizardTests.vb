@@ -16,13 +16,7 @@ Public Class SettingsWizardTests
     ''' The wizard reads and writes XMLs/ of the current folder, as the program starts it there.
     ''' </summary>
     Private Shared Function LoadSettingsCopy() As SettingsManager
-        Dim top As String = Checkout.Top()
-        Dim folder As String = Path.Combine(Path.GetTempPath(), "wizard-" & Guid.NewGuid().ToString())
-        Directory.CreateDirectory(Path.Combine(folder, "XMLs"))
-        For Each file As String In Directory.GetFiles(Path.Combine(top, "009_VelvaVan", "src", "XMLs"))
-            IO.File.Copy(file, Path.Combine(folder, "XMLs", Path.GetFileName(file)))
-        Next
-        Environment.CurrentDirectory = folder
+        Checkout.WorkInSettingsCopy()
         Dim manager As SettingsManager = SettingsManager.GetInstance()
         manager.LanguageModel = LanguageManager.GetInstance()
         manager.LanguageModel.Load("ENU")

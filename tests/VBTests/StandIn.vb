@@ -3,8 +3,8 @@ Imports System.IO
 Imports System.Net.Sockets
 
 ''' <summary>
-''' Test helper: runs a stand-in script of stubs/ with python3 on free ports for the test process
-''' (each named setting gets one, here and in the stand-in), and sends control lines to the last.
+''' Test helper: runs a stand-in of stubs/ on free ports for the test process (each named setting
+''' gets one, here and in the stand-in), and sends control lines to the last.
 ''' </summary>
 Public Class StandIn
     Implements IDisposable
@@ -12,8 +12,8 @@ Public Class StandIn
     Private mProcess As Process
     Private mControlPort As Integer
 
-    Public Sub New(ByVal script As String, ByVal ParamArray portSettings() As String)
-        Dim start As New ProcessStartInfo("python3", """" & Path.Combine(Checkout.Top(), "stubs", script) & """")
+    Public Sub New(ByVal program As String, ByVal standIn As String, ByVal ParamArray portSettings() As String)
+        Dim start As New ProcessStartInfo(program, """" & Path.Combine(Checkout.Top(), "stubs", standIn) & """")
         start.UseShellExecute = False
         start.RedirectStandardOutput = True
         For Each setting As String In portSettings
@@ -33,10 +33,11 @@ Public Class StandIn
     End Sub
 
     ''' <summary>
-    ''' Runs the message loop until the condition holds, for ten seconds at most.
+    ''' Runs the message loop until the condition holds, for ten seconds (or as many as given) at
+    ''' most.
     ''' </summary>
-    Public Shared Function WaitFor(ByVal condition As Func(Of Boolean)) As Boolean
-        Dim until As DateTime = DateTime.Now.AddSeconds(10)
+    Public Shared Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 10) As Boolean
+        Dim until As DateTime = DateTime.Now.AddSeconds(seconds)
         Do Until condition() OrElse DateTime.Now > until
             Windows.Forms.Application.DoEvents()
             Threading.Thread.Sleep(10)
@@ -65,7 +66,7 @@ Public Class SkypeStandIn
     Inherits StandIn
 
     Public Sub New()
-        MyBase.New(Path.Combine("Skype", "skype.py"), "VELVAVAN_SKYPE_PORT", "VELVAVAN_SKYPE_CONTROL_PORT")
+        MyBase.New("python3", Path.Combine("Skype", "skype.py"), "VELVAVAN_SKYPE_PORT", "VELVAVAN_SKYPE_CONTROL_PORT")
     End Sub
 End Class
 
@@ -78,7 +79,7 @@ Public Class ModemStandIn
     Public Shared ReadOnly Port As String = PortInFolder()
 
     Public Sub New()
-        MyBase.New(Path.Combine("Modem", "modem.py"), "VELVAVAN_MODEM_CONTROL_PORT")
+        MyBase.New("python3", Path.Combine("Modem", "modem.py"), "VELVAVAN_MODEM_CONTROL_PORT")
     End Sub
 
     Private Shared Function PortInFolder() As String
@@ -87,4 +88,15 @@ Public Class ModemStandIn
         Environment.SetEnvironmentVariable("VELVAVAN_MODEM_PORT", Path.Combine(folder, "ttyACM0"))
         Return Path.Combine(folder, "ttyACM0")
     End Function
+End Class
+
+''' <summary>
+''' The web account's stand-in (stubs/WebServices) on the port of the program's settings.
+''' </summary>
+Public Class WebServicesStandIn
+    Inherits StandIn
+
+    Public Sub New()
+        MyBase.New("mono", Path.Combine("WebServices", "bin", "Debug", "net48", "WebServices.exe"))
+    End Sub
 End Class
