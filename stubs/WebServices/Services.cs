@@ -298,6 +298,30 @@ namespace StandIns
 			}
 			return error;
 		}
+
+		/// <summary>
+		/// Makes the contacts file the phone dialer downloads from the account, "account.htm": a
+		/// "speed dial;name;;handle;" line for each contact kept.
+		/// </summary>
+		[WebMethod, SoapHeader("AuthSOAPHeaderValue")]
+		[SoapDocumentMethod(NS + "GenerateContactsFile", RequestNamespace = NS, ResponseNamespace = NS, Use = SoapBindingUse.Literal, ParameterStyle = SoapParameterStyle.Wrapped)]
+		public SettingsErrors GenerateContactsFile()
+		{
+			ContactsHeader header = AuthSOAPHeaderValue ?? new ContactsHeader();
+			SettingsErrors error = Account.Check(header.Username, header.Password, "GenerateContactsFile()");
+			if (error == SettingsErrors.NO_ERROR)
+			{
+				StringBuilder lines = new StringBuilder();
+				foreach (string line in Account.Read("contacts.txt", "").Split('\n'))
+				{
+					string[] contact = line.Split(';');
+					if (contact.Length == 5)
+						lines.AppendFormat("{0};{1};;{2};\n", contact[4], contact[2] != "" ? contact[2] : contact[3], contact[1]);
+				}
+				Account.Write(Account.Read("account.txt", "").Split(';')[0] + ".htm", lines.ToString());
+			}
+			return error;
+		}
 	}
 
 	/// <summary>

@@ -23,6 +23,7 @@ Public Class WebSettingsTests
         Dim inits As New ProgramInits
         inits.AddObserver(Me)
         inits.ReadLocalSettings()
+        inits.Setups.DisableWeb = False
         inits.Setups.MyWEBUserName = Encrypted("velvavan")
         inits.Setups.MyWEBPassword = Encrypted(password)
         Return inits

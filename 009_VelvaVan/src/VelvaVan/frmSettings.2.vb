@@ -451,6 +451,9 @@ Namespace VelvaVan
             ' backslashes sit at 3, 9 and 14, giving "C:\Users\name\" before the Startup folder is
             ' appended.
             Shortcut = Microsoft.VisualBasic.Strings.Left(Shortcut, Start(2)) + "Start Menu\Programs\Startup\"
+            ' Off Windows the path holds no backslash: there the desktop's autostart folder stands
+            ' for Startup, as the installer has it.
+            If Start(2) = 0 Then Shortcut = IO.Directory.CreateDirectory(IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "autostart")).FullName & "\"
             Try
                 Dim WshShell As New IWshRuntimeLibrary.WshShell
                 ' Check if shortcut already exists
@@ -500,6 +503,7 @@ Namespace VelvaVan
             ' Same folder as in StartFromStartUp. Both methods must build the path the same way,
             ' or removal misses the shortcut.
             Shortcut = Microsoft.VisualBasic.Strings.Left(Shortcut, Start(2)) + "Start Menu\Programs\Startup\"
+            If Start(2) = 0 Then Shortcut = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "autostart") & "\"
             Try
                 If My.Computer.FileSystem.FileExists(Shortcut & Application.ProductName & ".lnk") Then
                     My.Computer.FileSystem.DeleteFile(Shortcut & _
