@@ -15,7 +15,7 @@ Public Class ModemTests
 
     Public Sub New(ByVal standIn As ModemStandIn)
         mStandIn = standIn
-        SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        SynchronizationContext.SetSynchronizationContext(New ThreadContext())
         mModem = New Modem()
         AddHandler mModem.ModemError, Sub(sender, e) mSeen.Add("error " & e.ModemError.ToString())
         AddHandler mModem.ModemSIMStatus, Sub(sender, e) mSeen.Add("sim " & e.ModemSIMStatus.ToString())
@@ -106,6 +106,26 @@ Public Class ModemTests
         Assert.True(StandIn.WaitFor(Function() mSeen.Contains("sim OK")))
         Assert.Equal(Modem.ModemState.Idle, mModem.State)
     End Sub
+
+    ''' <summary>
+    ''' Runs what is posted to it on the thread that made it, when that thread's message loop runs
+    ''' (StandIn.WaitFor), as the program's window thread runs the modem's events. Mono's
+    ''' WindowsFormsSynchronizationContext posts to the thread of the first one made.
+    ''' </summary>
+    Private Class ThreadContext
+        Inherits SynchronizationContext
+
+        Private mControl As New Control
+
+        Public Sub New()
+            mControl.CreateControl()
+            Dim handle As IntPtr = mControl.Handle
+        End Sub
+
+        Public Overrides Sub Post(ByVal d As SendOrPostCallback, ByVal state As Object)
+            mControl.BeginInvoke(d, state)
+        End Sub
+    End Class
 
     Public Sub Dispose() Implements IDisposable.Dispose
         mModem.SilentDisconnect()
