@@ -14,7 +14,7 @@ Public Class SkypeManagerTests
     End Sub
 
     <Fact>
-    Public Sub AttachesLoadsProfileAndContactsFollowsACallAndAChatAndReconnects()
+    Public Sub AttachesLoadsProfileAndContactsFollowsCallsChatAndStatusAndReconnects()
         Dim manager As New SkypeManager
         Dim fills As Integer = 0
         Dim statuses As New List(Of String)
@@ -49,6 +49,16 @@ Public Class SkypeManagerTests
         mSkype.Control("CHAT alice.example call me at home")
         Assert.True(StandIn.WaitFor(Function() seen.Count = 4))
         Assert.Equal({"ringing bob.example", "in progress bob.example", "ended bob.example", "chat alice.example: call me at home"}, seen.ToArray())
+
+        manager.skypeSetOnlineStatus(SkypeOnlineStatus.osAway)
+        Assert.True(StandIn.WaitFor(Function() manager.skypeUserStatus = SkypeOnlineStatus.osAway))
+        Assert.Equal("", manager.PlaceCall(109))
+        Assert.Equal("carol.example", manager.PlaceCall(103))
+        Assert.True(StandIn.WaitFor(Function() manager("carol.example").Id > 0))
+        mSkype.Control("ANSWER carol.example")
+        Assert.True(StandIn.WaitFor(Function() seen.Count = 5))
+        Assert.Equal("in progress carol.example", seen(4))
+        mSkype.Control("HANGUP carol.example")
 
         mSkype.Control("LOGOUT")
         Assert.True(StandIn.WaitFor(Function() fills = 2))

@@ -63,7 +63,7 @@ Public Class WebSettingsTests
         changed.RedirectNumber = "+359444"
         inits.SetNewSettings(changed)
         Dim kept As String = Path.Combine(Checkout.Top(), "stubs", "WebServices", "bin", "Debug", "net48", "site", "App_Data", "settings.xml")
-        Assert.True(StandIn.WaitFor(Function() File.ReadAllText(kept).Contains("+359444")))
+        Assert.True(StandIn.WaitFor(Function() File.Exists(kept) AndAlso File.ReadAllText(kept).Contains("+359444")))
     End Sub
 
     <Fact>
