@@ -14,6 +14,7 @@ Control port ($VELVAVAN_SKYPE_CONTROL_PORT, 27273), for tries, a line each:
   CHAT handle text       the contact sends a chat message
   DTMF handle key        the contact presses a key in the call
   STATUS handle status   the contact's online status changes
+  ASK handle full name   a user asks to be added as a contact (BUDDYSTATUS 2)
   LOGOUT                 the user is logged out (CONNSTATUS LOGGEDOUT)
   DROP                   the connection to the program is dropped
 Every line received and sent is printed.
@@ -204,6 +205,10 @@ def control(line):
         elif name == "STATUS" and len(words) > 2 and words[1] in contacts:
             contacts[words[1]]["ONLINESTATUS"] = words[2].upper()
             reply("USER %s ONLINESTATUS %s" % (words[1], words[2].upper()))
+        elif name == "ASK" and len(words) > 1:
+            contacts[words[1]] = {"FULLNAME": " ".join(words[2:]) or words[1], "DISPLAYNAME": "", "ONLINESTATUS": "ONLINE",
+                                  "SPEEDDIAL": "", "BUDDYSTATUS": "2"}
+            reply("USER %s BUDDYSTATUS 2" % words[1])
         elif name == "LOGOUT":
             reply("CONNSTATUS LOGGEDOUT")
         elif name == "DROP":
