@@ -515,14 +515,16 @@ int mixerOpen(int *mixer, unsigned int id, int callback, int instance, int flags
 int mixerGetLineInfoA(int mixer, MIXERLINE *line, int flags)
 {
     char name[32];
-    int found;
+    int found, by_source = (flags & 0xF) == MIXER_GETLINEINFOF_SOURCE;
     if (mixer < 0 || mixer >= MAX_MIXERS || !mixer_name(mixer, name))
         return MMSYSERR_INVALHANDLE;
+    if (!by_source && (flags & 0xF) != MIXER_GETLINEINFOF_COMPONENTTYPE)
+        return MIXERR_INVALLINE;
     for (found = 0; found < LINE_COUNT; found++)
-        if ((flags & 0xF) == MIXER_GETLINEINFOF_SOURCE ? lines[found].destination == line->dwDestination && lines[found].source == line->dwSource
-                                                        : lines[found].type == line->dwComponentType)
+        if (by_source ? lines[found].destination == line->dwDestination && lines[found].source == line->dwSource
+                      : lines[found].type == line->dwComponentType)
             break;
-    if (found == LINE_COUNT || ((flags & 0xF) != MIXER_GETLINEINFOF_SOURCE && (flags & 0xF) != MIXER_GETLINEINFOF_COMPONENTTYPE))
+    if (found == LINE_COUNT)
         return MIXERR_INVALLINE;
     line->dwDestination = lines[found].destination;
     line->dwSource = lines[found].source < 0 ? 0 : lines[found].source;

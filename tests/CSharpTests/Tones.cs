@@ -29,25 +29,14 @@ namespace CSharpTests
 
 		public static void WriteDTMF(string path, string keys, int rate)
 		{
-			short[] samples = DTMF(keys, rate);
 			using (var writer = new BinaryWriter(File.Create(path)))
 			{
-				writer.Write(new[] { (byte) 'R', (byte) 'I', (byte) 'F', (byte) 'F' });
-				writer.Write(36 + samples.Length * 2);
-				writer.Write("WAVEfmt ".ToCharArray());
-				writer.Write(16);
-				writer.Write((short) 1);
-				writer.Write((short) 1);
-				writer.Write(rate);
-				writer.Write(rate * 2);
-				writer.Write((short) 2);
-				writer.Write((short) 16);
-				writer.Write("data".ToCharArray());
-				writer.Write(samples.Length * 2);
-				foreach (short s in samples)
+				writer.Write(new byte[44]);
+				foreach (short s in DTMF(keys, rate))
 				{
 					writer.Write(s);
 				}
+				StandIns.WaveFile.WriteHeader(writer, rate);
 			}
 		}
 	}

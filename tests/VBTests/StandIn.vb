@@ -83,10 +83,10 @@ Public Class ModemStandIn
     End Sub
 
     Private Shared Function PortInFolder() As String
-        Dim folder As String = Path.Combine(Path.GetTempPath(), "velvavan-modem-" & Process.GetCurrentProcess().Id)
-        Directory.CreateDirectory(folder)
-        Environment.SetEnvironmentVariable("VELVAVAN_MODEM_PORT", Path.Combine(folder, "ttyACM0"))
-        Return Path.Combine(folder, "ttyACM0")
+        Dim folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "velvavan-modem-" & Process.GetCurrentProcess().Id)).FullName
+        Dim modemPort As String = Path.Combine(folder, "ttyACM0")
+        Environment.SetEnvironmentVariable("VELVAVAN_MODEM_PORT", modemPort)
+        Return modemPort
     End Function
 End Class
 
