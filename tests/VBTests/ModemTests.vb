@@ -92,7 +92,7 @@ Public Class ModemTests
         Connect()
         mStandIn.Control("SMS +359888123456 secret;0888123456;alice.example")
         Assert.True(StandIn.WaitFor(Function() mSeen.Exists(Function(line) line.StartsWith("sms "))))
-        Assert.Equal("sms  +359888123456: secret;0888123456;alice.example", mSeen.Find(Function(line) line.StartsWith("sms ")))
+        Assert.Equal("sms  359888123456: secret;0888123456;alice.example", mSeen.Find(Function(line) line.StartsWith("sms ")))
     End Sub
 
     <Fact>

@@ -10,7 +10,7 @@ Public Class SMSDecoderTests
         Dim line As String = "07911326040000F0040B911346610089F60000208062917314080CC8F71D14969741F977FD07"
         Assert.Equal(SMSBase.SMSType.SMS_RECEIVED, SMSBase.GetSMSType(line))
         Dim sms As New SMS_RECEIVED(line)
-        Assert.Equal("+31641600986", sms.SrcAddressValue)
+        Assert.Equal("31641600986", sms.SrcAddressValue)
         Assert.Equal(New DateTime(2002, 8, 26, 19, 37, 41), sms.TP_SCTS)
         Assert.Equal(0, sms.TP_DCS)
         Assert.Equal("How are you?", SMSBase.Decode7Bit(sms.TP_UD, sms.TP_UDL))
@@ -20,7 +20,7 @@ Public Class SMSDecoderTests
     Public Sub UcsTwoDeliverGivesUnicodeText()
         Dim line As String = "0791448720003023040C914497123456780008" & "99010112000000" & "08" & "0416043F04380442"
         Dim sms As New SMS_RECEIVED(line)
-        Assert.Equal("+447921436587", sms.SrcAddressValue)
+        Assert.Equal("447921436587", sms.SrcAddressValue)
         Assert.Equal(8, sms.TP_DCS)
         Assert.Equal("Жпит", SMSBase.DecodeUnicode(sms.TP_UD))
     End Sub

@@ -57,6 +57,42 @@ Namespace My
                 Return CType(Me("VelvaVan_mserverVersionWS_VersionWebService"),String)
             End Get
         End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
+        Public Property LogAutoSave() As Boolean
+            Get
+                Return CType(Me("LogAutoSave"),Boolean)
+            End Get
+            Set
+                Me("LogAutoSave") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("Day")>  _
+        Public Property LogAutoSavePeriod() As String
+            Get
+                Return CType(Me("LogAutoSavePeriod"),String)
+            End Get
+            Set
+                Me("LogAutoSavePeriod") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("2000-01-01")>  _
+        Public Property LogAutoSaveLast() As Date
+            Get
+                Return CType(Me("LogAutoSaveLast"),Date)
+            End Get
+            Set
+                Me("LogAutoSaveLast") = value
+            End Set
+        End Property
     End Class
 
     <Global.Microsoft.VisualBasic.HideModuleNameAttribute(),  _

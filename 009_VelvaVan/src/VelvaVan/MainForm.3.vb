@@ -211,6 +211,7 @@ Partial Public Class MainForm
                     Dim enterdNewPin = frmPINNew.NewPIN.Trim
                     If enterdNewPin <> String.Empty Then
                         mModem.EnterPUK(enterdPUK, frmPINNew.NewPIN)
+                        mModem.PINCode = enterdNewPin
                         Dim existSetups As New ProgramInits.mySetups
 
                         existSetups = mModel.Setups

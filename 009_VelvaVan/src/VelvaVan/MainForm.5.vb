@@ -189,7 +189,12 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
-
+        Tracer()
+        btnUpdate.Enabled = False
+        lviewContacts.Items.Clear()
+        ListViewDictionary.Clear()
+        FillUsersFromSkype(lviewContacts)
+        tmrEnableBtnRefresh.Enabled = True
     End Sub
 
     Private Sub btnSaveLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveLog.Click
@@ -230,6 +235,27 @@ Partial Public Class MainForm
                 MessageBox.Show(lngErrors.LoadingLogError, lngErrors.ErrorTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Writes the log to a file in the program's folder, as History > Save does, once the period
+    ''' chosen in LogAutoSaveForm has passed since the last write.
+    ''' </summary>
+    Private Sub tmrLogAutoSave_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrLogAutoSave.Tick
+        If Not My.Settings.LogAutoSave Then Exit Sub
+        Dim due As Date = My.Settings.LogAutoSaveLast.AddDays(1)
+        If My.Settings.LogAutoSavePeriod = "Week" Then due = My.Settings.LogAutoSaveLast.AddDays(7)
+        If My.Settings.LogAutoSavePeriod = "Month" Then due = My.Settings.LogAutoSaveLast.AddMonths(1)
+        If Date.Now < due Then Exit Sub
+        Try
+            Using sw As New IO.StreamWriter(MyPath & "\Log_" & Date.Now.ToString("yyyyMMdd_HHmmss") & ".txt", False, System.Text.Encoding.ASCII)
+                sw.Write(txtBoxLog.Text)
+            End Using
+            My.Settings.LogAutoSaveLast = Date.Now
+            My.Settings.Save()
+        Catch ex As Exception
+            ExeptionLogger(ex.ToString)
+        End Try
     End Sub
 
     Private Sub btnAutoSaveLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAutoSaveLog.Click

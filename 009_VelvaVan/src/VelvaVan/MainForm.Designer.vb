@@ -109,6 +109,7 @@ Partial Class MainForm
         Me.tmrVoiceRecord = New System.Windows.Forms.Timer(Me.components)
         Me.tmrIncomingCall = New System.Windows.Forms.Timer(Me.components)
         Me.tmrWaitForPIN = New System.Windows.Forms.Timer(Me.components)
+        Me.tmrLogAutoSave = New System.Windows.Forms.Timer(Me.components)
         Me.MenuStrip1.SuspendLayout()
         Me.tabMain.SuspendLayout()
         Me.tabContacts.SuspendLayout()
@@ -999,6 +1000,11 @@ Partial Class MainForm
         'tmrWaitForPIN
         '
         Me.tmrWaitForPIN.Interval = 30000
+        '
+        'tmrLogAutoSave
+        '
+        Me.tmrLogAutoSave.Enabled = True
+        Me.tmrLogAutoSave.Interval = 60000
         '
         'MainForm
         '

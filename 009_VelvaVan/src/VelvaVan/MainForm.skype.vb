@@ -450,6 +450,7 @@ Partial Public Class MainForm
         ' Set Item's Balloon Description
         item.ToolTipText = item.Text & " (" & user.Handle & ")"
         item.SubItems.Add(user.SpeedDial)
+        item.Tag = user.Handle
         ListViewDictionary.Add(user.Handle, item)
     End Sub
 

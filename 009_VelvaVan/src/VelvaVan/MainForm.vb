@@ -164,6 +164,7 @@ Partial Public Class MainForm
     Friend WithEvents tmrVoiceRecord As System.Windows.Forms.Timer
     Friend WithEvents tmrIncomingCall As System.Windows.Forms.Timer
     Friend WithEvents tmrWaitForPIN As System.Windows.Forms.Timer
+    Friend WithEvents tmrLogAutoSave As System.Windows.Forms.Timer
 
     Private mModel As ProgramInits
     Private History As HistoryManager

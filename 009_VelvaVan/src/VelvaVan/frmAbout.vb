@@ -23,6 +23,8 @@ Public Class frmAbout
             g.DrawImage(My.Resources.about, 0, 0)
             g.DrawString("Ver. " + My.Application.Info.Version.Major.ToString + "." + My.Application.Info.Version.Minor.ToString + "." + My.Application.Info.Version.Build.ToString + ".c", New Font("Tahoma", 10, FontStyle.Bold), New SolidBrush(Color.FromArgb(31, 40, 44)), 205, 267)
             SetBitmap(MyBitmap)
+            ' Mono paints the form over what the layered window shows: the form shows the bitmap.
+            Me.BackgroundImage = MyBitmap
         Catch ex As Exception
             ExeptionLogger(ex.Message)
         End Try

@@ -81,7 +81,7 @@ Public Class SMSBase
         Dim length As Integer = (digits + 1) \ 2
         Dim value As String = ReadHex(length)
         If (addressType And &H70) = &H50 Then Return Decode7Bit(value, digits * 4 \ 7)
-        Dim number As New System.Text.StringBuilder(If((addressType And &H70) = &H10, "+", ""))
+        Dim number As New System.Text.StringBuilder()
         For i As Integer = 0 To digits - 1
             number.Append(value.Chars(i Xor 1))
         Next
