@@ -46,6 +46,8 @@ namespace IWshRuntimeLibrary
 
 		public void Save()
 		{
+			// Windows' desktop and menu folders always exist; a fresh Linux account may lack them.
+			Directory.CreateDirectory(Path.GetDirectoryName(FullName));
 			File.WriteAllLines(FullName, new[]
 			{
 				"TargetPath=" + TargetPath,

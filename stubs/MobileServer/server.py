@@ -37,8 +37,10 @@ def decode_password(user, encoded):
 class Contacts(http.server.BaseHTTPRequestHandler):
     def do_GET(self):
         print("HTTP GET " + self.path, flush=True)
-        path = os.path.join(DATA, os.path.basename(self.path))
-        if not self.path.endswith(".htm") or not os.path.exists(path):
+        # Names are matched without regard to case, as a server on Windows matches them.
+        name = os.path.basename(self.path).lower()
+        path = next((os.path.join(DATA, f) for f in os.listdir(DATA) if f.lower() == name), "")
+        if not name.endswith(".htm") or not path:
             self.send_error(404)
             return
         with open(path, "rb") as file:
@@ -57,8 +59,8 @@ def answer(request):
     parts = request.split(",")
     if len(parts) != 3 or parts[2] != "REFRESH" or len(parts[0]) < 3:
         return b"ACCESS DENIED" + END
-    accounts = {fields[0]: fields[1] for fields in lines("accounts.txt")}
-    if accounts.get(parts[0]) != decode_password(parts[0], parts[1]):
+    accounts = {fields[0].upper(): fields[1] for fields in lines("accounts.txt")}
+    if accounts.get(parts[0].upper()) != decode_password(parts[0], parts[1]):
         return b"ACCESS DENIED" + END
     records = bytearray()
     for quick_dial, status in lines("statuses.txt"):

@@ -104,12 +104,14 @@ def call_of(handle):
 
 
 def place_call(target):
-    """CALL handle[, handle...]: routes and rings each; a contact answers, an unknown name fails."""
+    """CALL handle[, handle...]: routes and rings each (a contact's speed dial calls that contact,
+    a number with "+" or "00" is a SkypeOut call); an unknown name fails."""
     for handle in [h.strip() for h in target.split(",")]:
+        handle = next((h for h, c in contacts.items() if c["SPEEDDIAL"] == handle), handle)
         number = next(numbers)
         calls[number] = {"PARTNER_HANDLE": handle, "STATUS": "ROUTING"}
         reply("CALL %d STATUS ROUTING" % number)
-        if handle not in contacts and not handle.startswith("+"):
+        if handle not in contacts and not handle.startswith(("+", "00")):
             reply("CALL %d FAILUREREASON 4" % number)
             set_call_status(number, "FAILED")
         else:

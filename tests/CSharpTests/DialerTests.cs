@@ -1,4 +1,5 @@
 using System;
+using System.Diagnostics;
 using System.IO;
 using System.Reflection;
 using System.Windows.Forms;
@@ -35,6 +36,7 @@ namespace CSharpTests
 			string wav = Path.Combine(phone, "line.wav");
 			Environment.SetEnvironmentVariable("VELVAVAN_PHONE_DIR", phone);
 			Environment.SetEnvironmentVariable("VELVAVAN_PHONE_WAVEIN", wav);
+			File.Delete(Velvavan.Constants.PATH + "velvavan.dat");
 			Velvavan.Form1 dialer = new Velvavan.Form1();
 			dialer.Show();
 			dialer.phones.Data.Clear();
@@ -54,6 +56,34 @@ namespace CSharpTests
 			File.WriteAllText(Path.Combine(phone, "ring"), "");
 			Assert.True(WaitFor(() => callLog.Items.Contains("Incoming call.")));
 			Assert.True(WaitFor(() => callLog.Items.Contains("Caller keys: 4#")));
+
+			// Server Settings' OK (the name saved upper-cased), then Contacts > Update: the
+			// account's contacts come from the contacts server stand-in.
+			string top = Path.GetDirectoryName(typeof(DialerTests).Assembly.Location);
+			while (!Directory.Exists(Path.Combine(top, "stubs"))) top = Path.GetDirectoryName(top);
+			ProcessStartInfo start = new ProcessStartInfo("python3", "\"" + Path.Combine(top, "stubs", "MobileServer", "server.py") + "\"");
+			start.UseShellExecute = false;
+			start.RedirectStandardOutput = true;
+			start.EnvironmentVariables["VELVAVAN_MOBILE_PORT"] = "5556";
+			Process server = Process.Start(start);
+			try
+			{
+				server.StandardOutput.ReadLine();
+				typeof(Velvavan.Form1).GetMethod("subitemSettings_Click", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(dialer, new object[] { null, EventArgs.Empty });
+				object settings = Field(dialer, "form3");
+				((TextBox) Field(settings, "txtUsername")).Text = "velvavan";
+				((TextBox) Field(settings, "txtPassword")).Text = "secret";
+				((TextBox) Field(settings, "txtServer")).Text = "127.0.0.1";
+				((TextBox) Field(settings, "txtPort")).Text = "5556";
+				settings.GetType().GetMethod("btnOK_Click", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(settings, new object[] { null, EventArgs.Empty });
+				Assert.Equal("VELVAVAN", dialer.options.Username);
+				typeof(Velvavan.Form1).GetMethod("subitemUpdate_Click", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(dialer, new object[] { null, EventArgs.Empty });
+				Assert.Equal(3, dialer.contacts.Data.Count);
+			}
+			finally
+			{
+				server.Kill();
+			}
 			dialer.Dispose();
 		}
 	}

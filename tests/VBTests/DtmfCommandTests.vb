@@ -30,6 +30,17 @@ Public Class DtmfCommandTests
         Assert.False(inits.Setups.MyPhoneIsSmartPhone)
         keyed("0044123456#")
         Assert.Contains("Place CALL to: 0044123456", log.Text)
+
+        ' "06" takes over the one call in progress: one missed entry becomes received.
+        Dim skypeSays As Action(Of String) = Sub(line) GetType(Skype.SkypeManager).GetMethod("SkypeRespondManager", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(main.mSkype, {line})
+        skypeSays("CALL 1001 STATUS ROUTING")
+        skypeSays("CALL 1001 STATUS INPROGRESS")
+        Dim calls As CallRegister = CType(GetType(MainForm).GetField("ModemCallRegister", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main), CallRegister)
+        calls.AddMissedCall("alice.example")
+        calls.AddMissedCall("bob.example")
+        keyed("06#")
+        Assert.Equal(1, calls.MissedCount)
+        Assert.Equal(1, calls.ReceivedCount)
     End Sub
 
 End Class

@@ -18,10 +18,12 @@ Public Class Balloon
     End Sub
 
     ''' <summary>
-    ''' A shown balloon goes away when its icon is shown anew.
+    ''' A shown balloon goes away when its icon is shown anew. Not on Mono: there hiding the icon
+    ''' takes it out of the tray, which may destroy the icon's window with its own, and the next
+    ''' icon change then fails. Mono's balloon closes after its timeout or when the next is shown.
     ''' </summary>
     Public Shared Sub HideBalloon(ByVal icon As NotifyIcon)
-        If icon.Visible Then
+        If icon.Visible AndAlso Type.GetType("Mono.Runtime") Is Nothing Then
             icon.Visible = False
             icon.Visible = True
         End If

@@ -947,7 +947,7 @@ namespace Velvavan
 									string dtmf = "*"+(contacts.CallingContact().QuickDial)+"#";
 									tapi.SendDTMF(dtmf);
 									lbxCallInfo.Items.Add("DTMF sent: "+dtmf);
-									history.Data.Add(new HistoryLine(contacts.CallingContact().Name, contacts.CallingContact().QuickDial, HistoryLine.HistoryStatus.STATUS_INCOMING, DateTime.Now));
+									history.Data.Add(new HistoryLine(contacts.CallingContact().Name, contacts.CallingContact().QuickDial, HistoryLine.HistoryStatus.STATUS_OUTGOING, DateTime.Now));
 									history.Save();
 								}
 							}
@@ -1082,6 +1082,7 @@ namespace Velvavan
 			form2.edit = edit;
 			// A form becomes a child of Form1 only as a control that is no top-level window.
 			form2.TopLevel = false;
+			form2.FormBorderStyle = FormBorderStyle.None;
 			form2.Parent = this;
 			form2.Location = new Point(0,0);
 			form2.Show();
@@ -1188,6 +1189,8 @@ namespace Velvavan
 			btnCallBack.Hide();
 			lblCallNumber.Hide();
 			lbxCallInfo.Hide();
+			// A hidden control keeps the focus on Mono: the form takes it back for its keys.
+			this.Focus();
 
 			// The main menu is rebuilt on every page change. The shared "Menu" entries come first,
 			// then one page-specific entry.
@@ -1348,6 +1351,8 @@ namespace Velvavan
 		private void subitemUpdate_Click(object sender, EventArgs e)
 		{
 		//UpdateList
+			// The server settings may have changed since the start.
+			net = new Network(options.Server, options.Port, this);
 			net.Update(options.Username, options.Password);
 			// A fresh Contacts object is made, which also resets the selection.
 			contacts = new Contacts();
@@ -1365,6 +1370,7 @@ namespace Velvavan
 			form3 = new Form3(wS, hS);
 			// A form becomes a child of Form1 only as a control that is no top-level window.
 			form3.TopLevel = false;
+			form3.FormBorderStyle = FormBorderStyle.None;
 			form3.Parent = this;
 			form3.Location = new Point(0,0);
 			form3.Show();
@@ -1376,6 +1382,7 @@ namespace Velvavan
 			form4 = new Form4(wS, hS);
 			// A form becomes a child of Form1 only as a control that is no top-level window.
 			form4.TopLevel = false;
+			form4.FormBorderStyle = FormBorderStyle.None;
 			form4.Parent = this;
 			form4.Location = new Point(0,0);
 			form4.Show();

@@ -66,7 +66,7 @@ Partial Public Class MainForm
     ByVal Sender As System.Object, ByVal e As ModemSIMStatusEventArgs) Handles mModem.ModemSIMStatus
         Select Case e.ModemSIMStatus
             Case Modem.ModemSIMStatusEnum.NoSIM
-                SetBlinkTrayIcon("VelvaVan " & Languages.lngTrayMessages.BalloonTitleWarning, Languages.lngTrayMessages.BalloonTextNoSIM, My.Resources.Resources.Online, 4000)
+                SetBlinkTrayIcon(Languages.lngTrayMessages.BalloonTitleWarning, Languages.lngTrayMessages.BalloonTextNoSIM, My.Resources.Resources.Online, 4000)
                 SetTrayText("VelvaVan (" & Languages.lngTrayMessages.TextNoSIM & ")", My.Resources.Resources.Online)
             Case Modem.ModemSIMStatusEnum.OK
                 If mModel.Setups.SIMPIN <> mModem.PINCode Then

@@ -411,7 +411,11 @@ Partial Public Class MainForm
         mSkype.JoinToConference(speedDial)
     End Sub
     Private Sub SkypeConfExclude(ByVal speedDial As Integer)
+        ' A call joined by "02" holds the speed dial it was placed to; others hold the handle.
         mSkype.CancelCall(speedDial)
+        For Each contact As SkypeUser In mSkype.skypeGetContacts
+            If contact.SpeedDial = speedDial.ToString Then mSkype.CancelCall(contact.Handle)
+        Next
     End Sub
 
     Private Sub SkypeIncomingCallHandler(ByVal skypeHandle As String) Handles mSkype.skypeIncommingCall

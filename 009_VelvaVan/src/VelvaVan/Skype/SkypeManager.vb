@@ -926,8 +926,7 @@ Public Class SkypeManager
     End Property
 
     ''' <summary>
-    ''' Always returns a 17-slot array with matches packed from index 0. The remaining slots are
-    ''' default structures (Id 0, Nothing handle), so callers must stop at the first of them.
+    ''' Returns only the calls with that status, in snapshot order; Length is their number.
     ''' </summary>
     Public ReadOnly Property skypeGetCallsByStatus(ByVal status As SkypeCallStatus) As SkypeCall()
 
@@ -954,6 +953,7 @@ Public Class SkypeManager
                     End If
                 End If
             Next
+            ReDim Preserve actCalls(i - 1)
             Return actCalls
         End Get
 
