@@ -30,4 +30,13 @@ Public Module Checkout
         Environment.CurrentDirectory = mSettingsCopy
         Return mSettingsCopy
     End Function
+
+    ''' <summary>
+    ''' The program's main window (its My.Forms instance), made in the settings copy.
+    ''' </summary>
+    Public Function MainWindow() As VelvaVan.MainForm
+        WorkInSettingsCopy()
+        Dim forms As Object = GetType(VelvaVan.MainForm).Assembly.GetType("My.MyProject").GetProperty("Forms", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
+        Return CType(forms.GetType().GetProperty("MainForm").GetValue(forms), VelvaVan.MainForm)
+    End Function
 End Module

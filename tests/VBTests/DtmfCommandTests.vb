@@ -10,10 +10,7 @@ Public Class DtmfCommandTests
 
     <Fact>
     Public Sub KeypadCommandsSetTheStatusAndTheSmartphoneAndDialNumbers()
-        Checkout.WorkInSettingsCopy()
-        Dim program As Assembly = GetType(MainForm).Assembly
-        Dim forms As Object = program.GetType("My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-        Dim main As MainForm = CType(forms.GetType().GetProperty("MainForm").GetValue(forms), MainForm)
+        Dim main As MainForm = Checkout.MainWindow()
         Dim inits As New ProgramInits
         inits.ReadLocalSettings()
         inits.Setups.DisableWeb = True

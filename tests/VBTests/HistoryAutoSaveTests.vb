@@ -10,11 +10,8 @@ Public Class HistoryAutoSaveTests
 
     <Fact>
     Public Sub WritesTheLogOnlyOnceTheWeekHasPassed()
-        Checkout.WorkInSettingsCopy()
-        Dim program As Assembly = GetType(MainForm).Assembly
-        Dim forms As Object = program.GetType("My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-        Dim main As MainForm = CType(forms.GetType().GetProperty("MainForm").GetValue(forms), MainForm)
-        Dim settings As Object = program.GetType("My.MySettings").GetProperty("Default").GetValue(Nothing)
+        Dim main As MainForm = Checkout.MainWindow()
+        Dim settings As Object = GetType(MainForm).Assembly.GetType("My.MySettings").GetProperty("Default").GetValue(Nothing)
         Dim setting As Action(Of String, Object) = Sub(name, value) settings.GetType().GetProperty(name).SetValue(settings, value)
         Dim folder As String = CStr(GetType(MainForm).GetField("MyPath", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main))
         Dim tick As Action = Sub() GetType(MainForm).GetMethod("tmrLogAutoSave_Tick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(main, {Nothing, EventArgs.Empty})

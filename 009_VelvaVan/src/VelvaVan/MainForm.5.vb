@@ -201,14 +201,21 @@ Partial Public Class MainForm
         Tracer()
         If SaveFileDialogLog.ShowDialog() = DialogResult.OK Then
             Try
-                ' ASCII encoding turns any non-ASCII character in the log into "?".
-                Using sw As New IO.StreamWriter(SaveFileDialogLog.FileName, False, System.Text.Encoding.ASCII)
-                    sw.Write(txtBoxLog.Text)
-                End Using
+                WriteLog(SaveFileDialogLog.FileName)
             Catch ex As Exception
                 MessageBox.Show(lngErrors.SavingLogError, lngErrors.ErrorTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Writes the log into the file, for History > Save and its auto save.
+    ''' </summary>
+    Private Sub WriteLog(ByVal fileName As String)
+        ' ASCII encoding turns any non-ASCII character in the log into "?".
+        Using sw As New IO.StreamWriter(fileName, False, System.Text.Encoding.ASCII)
+            sw.Write(txtBoxLog.Text)
+        End Using
     End Sub
 
     Private Sub btnClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClear.Click
@@ -248,9 +255,7 @@ Partial Public Class MainForm
         If My.Settings.LogAutoSavePeriod = "Month" Then due = My.Settings.LogAutoSaveLast.AddMonths(1)
         If Date.Now < due Then Exit Sub
         Try
-            Using sw As New IO.StreamWriter(MyPath & "\Log_" & Date.Now.ToString("yyyyMMdd_HHmmss") & ".txt", False, System.Text.Encoding.ASCII)
-                sw.Write(txtBoxLog.Text)
-            End Using
+            WriteLog(MyPath & "\Log_" & Date.Now.ToString("yyyyMMdd_HHmmss") & ".txt")
             My.Settings.LogAutoSaveLast = Date.Now
             My.Settings.Save()
         Catch ex As Exception
