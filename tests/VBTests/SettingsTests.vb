@@ -33,6 +33,9 @@ Public Class SettingsTests
         office.SpeedDial = 2
         changed.ForwardList = {office}
         inits.SetNewSettings(changed)
+        ' The language is switched between two saves: neither writer puts back what the other wrote.
+        Dim switchLanguage As Reflection.MethodInfo = GetType(ProgramInits).Assembly.GetType("VelvaVan.Languages").GetMethod("ChangeCurrentLanguage")
+        switchLanguage.Invoke(Nothing, {2})
 
         Dim again As ProgramInits = Model()
         Assert.Equal("+359123", again.Setups.RedirectNumber)
@@ -41,7 +44,9 @@ Public Class SettingsTests
         Assert.Equal("Sales & Support", again.Setups.ForwardList(0).Name)
         Assert.Equal("+359444", again.Setups.ForwardList(0).Phone)
         changed.DisableWeb = False
-        again.SetNewSettings(changed)
+        inits.SetNewSettings(changed)
+        Assert.Contains("<Language>2</Language>", File.ReadAllText(Path.Combine("XMLs", "setupsXML.xml")))
+        switchLanguage.Invoke(Nothing, {1})
     End Sub
 
     <Fact>

@@ -506,8 +506,9 @@ Module Languages
     Public Sub ChangeCurrentLanguage(ByVal LanguageID As Integer)
 
         ' Writes into the element's first child, its text node, so the Language element must
-        ' already hold a value; an empty element has no child and this line throws. It relies on
-        ' setupsXml having been loaded by GetCurrentLanguage.
+        ' already hold a value; an empty element has no child and this line throws. The file is
+        ' loaded first, so the settings saved since the start are kept.
+        setupsXml.Load(MyPath & "\XMLs\setupsXML.xml")
         setupsXml.SelectSingleNode("/Root/Setups/Language").FirstChild.Value = LanguageID.ToString
         ' The file is rewritten at once, so the chosen language survives a restart even if nothing
         ' else is saved.
