@@ -158,7 +158,8 @@ namespace StandIns
 		}
 
 		/// <summary>
-		/// Keeps the settings sent and answers their new time stamp.
+		/// Keeps the settings sent and answers their new time stamp. Only real entries are kept, as
+		/// a server keeps rows: no empty receive numbers, no forward items without a name.
 		/// </summary>
 		[WebMethod, SoapHeader("AuthSOAPHeaderValue")]
 		[SoapDocumentMethod(NS + "UpdateWebSettings", RequestNamespace = NS, ResponseNamespace = NS, Use = SoapBindingUse.Literal, ParameterStyle = SoapParameterStyle.Wrapped)]
@@ -168,6 +169,8 @@ namespace StandIns
 			result.ErrorCode = Check("UpdateWebSettings");
 			if (result.ErrorCode == SettingsErrors.NO_ERROR)
 			{
+				settings.ReceiveList = Array.FindAll(settings.ReceiveList ?? new string[0], number => number != null);
+				settings.ForwardList = Array.FindAll(settings.ForwardList ?? new ForwardListItem[0], item => item != null && item.Name != null);
 				using (StringWriter xml = new StringWriter())
 				{
 					new XmlSerializer(typeof(WebSettingsItem)).Serialize(xml, settings);

@@ -29,23 +29,32 @@ Public Class WebSettingsTests
         Return inits
     End Function
 
+    ''' <summary>
+    ''' The program uploads its own settings with a receive list; the same account on a computer
+    ''' whose files are older takes them down into its files.
+    ''' </summary>
     <Fact>
     Public Sub NewerSettingsOfTheAccountComeDownIntoTheFiles()
-        Dim account As New mserverSettingsWS.SettingsWebService()
-        account.AuthSOAPHeaderValue = New mserverSettingsWS.AuthSOAPHeader()
-        account.AuthSOAPHeaderValue.Username = Encrypted("velvavan")
-        account.AuthSOAPHeaderValue.Password = Encrypted("secret")
-        Dim sent As New mserverSettingsWS.WebSettingsItem()
+        Dim setupsFile As String = Path.Combine(Checkout.WorkInSettingsCopy(), "XMLs", "setupsXML.xml")
+        Dim receiveFile As String = Path.Combine(Checkout.WorkInSettingsCopy(), "XMLs", "receiveListsXML.xml")
+        Dim setupsBefore As String = File.ReadAllText(setupsFile)
+        Dim receiveBefore As String = File.ReadAllText(receiveFile)
+        Dim uploader As ProgramInits = Model("secret")
+        Dim sent As ProgramInits.mySetups = uploader.Setups
         sent.RedirectNumber = "+359555"
         sent.RingsBeforeRedirect = 6
-        sent.ReceiveList = {"+359111"}
-        sent.ForwardList = {}
-        Dim stamp As String = account.UpdateWebSettings(sent).TimeStamp
+        sent.receiveList = {"+359111", "+359222", Nothing}
+        uploader.SetNewSettings(sent)
+        Assert.True(StandIn.WaitFor(Function() uploader.Setups.TimeStamp <> sent.TimeStamp))
+        File.WriteAllText(setupsFile, setupsBefore)
+        File.WriteAllText(receiveFile, receiveBefore)
 
         Dim inits As ProgramInits = Model("secret")
-        inits.Setups.TimeStamp = DateTime.Parse(stamp).AddDays(-1).ToString("s")
+        inits.Setups.TimeStamp = DateTime.Parse(uploader.Setups.TimeStamp).AddDays(-1).ToString("s")
+        mErrors.Clear()
         inits.WebPopulationCheck()
-        Assert.True(StandIn.WaitFor(Function() File.ReadAllText(Path.Combine("XMLs", "setupsXML.xml")).Contains("<RedirectNumber>+359555</RedirectNumber>")))
+        Assert.True(StandIn.WaitFor(Function() File.ReadAllText(setupsFile).Contains("<RedirectNumber>+359555</RedirectNumber>")))
+        Assert.True(StandIn.WaitFor(Function() File.ReadAllText(receiveFile).Contains("<ReceiveList>+359222</ReceiveList>")))
         Assert.Equal(6, inits.Setups.RingsBeforeRedirect)
         Assert.Equal("", mErrors(mErrors.Count - 1))
 
