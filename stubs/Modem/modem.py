@@ -37,7 +37,8 @@ CALL_STATES = {"active": 0, "alerting": 3, "incoming": 4}
 lock = threading.RLock()
 modem = {"echo": True, "sim": "READY", "pin": os.environ.get("VELVAVAN_MODEM_PIN", "1234"),
          "puk": os.environ.get("VELVAVAN_MODEM_PUK", "12345678"), "tries": 3, "signal": 21,
-         "operator": "VelvaNet", "call": None, "number": "", "master": None}
+         "operator": "VelvaNet", "call": None, "number": "", "master": None,
+         "slave": None, "reader": None}
 messages = {}
 
 
@@ -187,27 +188,37 @@ def plug():
             if os.path.lexists(PORT):
                 os.remove(PORT)
             os.symlink(os.ttyname(slave), PORT)
-            modem["master"] = master
-            threading.Thread(target=read_port, args=(master, slave), daemon=True).start()
+            modem["master"], modem["slave"] = master, slave
+            modem["reader"] = threading.Thread(target=read_port, args=(master,), daemon=True)
+            modem["reader"].start()
 
 
 def unplug():
+    """As Windows tells of a removal only once the device is gone, the line is hung up first: its
+    master end is closed, and the link is removed once the slave end sees the hang-up (a select
+    in read_port holds the master end until it returns)."""
     with lock:
         if modem["master"] is not None:
+            modem["reader"] = None
+            os.close(modem["master"])
+            hang_up = select.poll()
+            hang_up.register(modem["slave"], select.POLLHUP)
+            hang_up.poll(1000)
+            os.close(modem["slave"])
             os.remove(PORT)
             modem["master"] = modem["call"] = None
 
 
-def read_port(master, slave):
-    """Reads the program's lines until the modem is pulled out; then both ends are closed (the
-    program's side of the line hangs up)."""
+def read_port(master):
+    """Reads the program's lines until the modem is pulled out (unplug closes the line)."""
     pending = b""
-    while modem["master"] == master:
-        if not select.select([master], [], [], 0.2)[0]:
-            continue
+    reader = threading.current_thread()
+    while modem["reader"] is reader:
         try:
+            if not select.select([master], [], [], 0.2)[0]:
+                continue
             data = os.read(master, 4096)
-        except OSError:
+        except (OSError, ValueError):
             break
         pending += data
         while b"\r" in pending or b"\n" in pending:
@@ -215,8 +226,6 @@ def read_port(master, slave):
             line, pending = pending[:end].decode("latin-1").strip(), pending[end + 1:]
             if line:
                 command(line)
-    os.close(master)
-    os.close(slave)
 
 
 def listen():
