@@ -430,7 +430,8 @@ Public Class ProgramInits
         Try
             ' Only existing elements are overwritten; a missing element throws and nothing is
             ' saved. Modem settings, UserID and NameToDisplay are not written back, so their file
-            ' values persist. The file is loaded first, so the language saved since the start is kept.
+            ' values persist. The file is loaded first, so the language saved since the start is
+            ' kept.
             setupsXml.Load(MyPath & "\XMLs\setupsXML.xml")
             For Each SetupsNode In setupsXml.SelectNodes("Root/Setups[UserID='1']")
                 '
