@@ -218,7 +218,7 @@ def read_port(master):
             if not select.select([master], [], [], 0.2)[0]:
                 continue
             data = os.read(master, 4096)
-        except (OSError, ValueError):
+        except OSError:
             break
         pending += data
         while b"\r" in pending or b"\n" in pending:

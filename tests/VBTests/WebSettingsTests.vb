@@ -35,8 +35,9 @@ Public Class WebSettingsTests
     ''' </summary>
     <Fact>
     Public Sub NewerSettingsOfTheAccountComeDownIntoTheFiles()
-        Dim setupsFile As String = Path.Combine(Checkout.WorkInSettingsCopy(), "XMLs", "setupsXML.xml")
-        Dim receiveFile As String = Path.Combine(Checkout.WorkInSettingsCopy(), "XMLs", "receiveListsXML.xml")
+        Dim folder As String = Path.Combine(Checkout.WorkInSettingsCopy(), "XMLs")
+        Dim setupsFile As String = Path.Combine(folder, "setupsXML.xml")
+        Dim receiveFile As String = Path.Combine(folder, "receiveListsXML.xml")
         Dim setupsBefore As String = File.ReadAllText(setupsFile)
         Dim receiveBefore As String = File.ReadAllText(receiveFile)
         Dim uploader As ProgramInits = Model("secret")
