@@ -84,7 +84,38 @@ namespace CSharpTests
 			{
 				server.Kill();
 			}
+
+			// Left and Right stop at the first and the last of the five pages.
+			MethodInfo keyDown = typeof(Velvavan.Form1).GetMethod("Form1_KeyDown", BindingFlags.Instance | BindingFlags.NonPublic);
+			for (int i = 0; i < 5; i++) keyDown.Invoke(dialer, new object[] { dialer, new KeyEventArgs(Keys.Left) });
+			Assert.Equal(0, dialer.options.Page);
+			for (int i = 0; i < 5; i++) keyDown.Invoke(dialer, new object[] { dialer, new KeyEventArgs(Keys.Right) });
+			Assert.Equal(4, dialer.options.Page);
 			dialer.Dispose();
+		}
+
+		[Fact]
+		public void BriefSeparateTonesAreNoKeyAndAHeldOneIs()
+		{
+			Type decoderType = typeof(Velvavan.Form1).Assembly.GetType("Velvavan.Decoder");
+			object decoder = Activator.CreateInstance(decoderType);
+			short[] tone = new short[256];
+			Array.Copy(Tones.DTMF("5", 8000), 800, tone, 0, 256);
+			string keys = "";
+			Action<short[]> block = samples =>
+			{
+				object[] args = { samples, 256u, ' ' };
+				if ((int) decoderType.GetMethod("decoder").Invoke(decoder, args) == 1) keys += args[2];
+			};
+			for (int blip = 0; blip < 8; blip++)
+			{
+				block(tone);
+				for (int i = 0; i < 3; i++) block(new short[256]);
+			}
+			Assert.Equal("", keys);
+			for (int i = 0; i < 6; i++) block(tone);
+			for (int i = 0; i < 3; i++) block(new short[256]);
+			Assert.Equal("5", keys);
 		}
 	}
 }

@@ -108,11 +108,10 @@ namespace Velvavan
             get { return selection; }
             set
             {
-                // Values below zero clamp to 0, but a value equal to Count passes through and
-                // points one past the last contact.
+                // Values below zero clamp to 0 and values from Count up to the last contact.
                 if (value < 0)
                     selection = 0;
-                else if (value > data.Count)
+                else if (value >= data.Count)
                     selection = data.Count - 1;
                 else
                     selection = value;
@@ -127,11 +126,10 @@ namespace Velvavan
             get { return caller; }
             set
             {
-                // Same clamping as Selection, so a value equal to Count points one past the end
-                // and CallingContact then throws.
+                // Same clamping as Selection.
                 if (value < 0)
                     caller = 0;
-                else if (value > data.Count)
+                else if (value >= data.Count)
                     caller = data.Count - 1;
                 else
                     caller = value;

@@ -172,7 +172,7 @@ namespace Velvavan
                 {
                     // A cell unseen for more than mcount blocks is treated as a released key; it
                     // is reported only if it was seen on more than mpress blocks, and the
-                    // strongest such cell wins.
+                    // strongest such cell wins. Its press count starts again either way.
                     if (count[m, n] > mcount)
                     {
                         count[m, n] = 0;
@@ -182,6 +182,7 @@ namespace Velvavan
                             row = n;
                             mpress = pressed[m, n];
                         }
+                        pressed[m, n] = 0;
                     }
                 }
             }

@@ -589,6 +589,7 @@ namespace Velvavan
 			// The finished off-screen bitmap is copied to the screen.
 			e.Graphics.DrawImage(model, 0, 0, this.ClientRectangle, GraphicsUnit.Pixel);
 			g.Dispose();
+			model.Dispose();
 		}
 		private void Form1_Resize(object sender, EventArgs e)
 		{
@@ -810,11 +811,11 @@ namespace Velvavan
 			}
 			else if (e.KeyCode == Keys.Left)
 			{
-				ChangePage(options.Page-1);
+				if (options.Page > 0) ChangePage(options.Page-1);
 			}
 			else if (e.KeyCode == Keys.Right)
 			{
-				ChangePage(options.Page+1);
+				if (options.Page < 4) ChangePage(options.Page+1);
 			}
 			else if (e.KeyCode == Keys.Up)
 			{
@@ -1479,8 +1480,8 @@ namespace Velvavan
 			System.IO.TextWriter w = null;
 			try 
 			{ 
-				// The log file is written in ASCII.
-				w = new System.IO.StreamWriter(System.IO.File.Open(Constants.PATH+"log.txt", System.IO.FileMode.OpenOrCreate), System.Text.Encoding.ASCII);
+				// The log file is written in ASCII, each line added at its end.
+				w = new System.IO.StreamWriter(System.IO.File.Open(Constants.PATH+"log.txt", System.IO.FileMode.Append), System.Text.Encoding.ASCII);
 				w.WriteLine(txt);
 			}
 			catch (Exception) { }

@@ -135,8 +135,10 @@ namespace Velvavan
 
 		private void txtPhone_KeyPress(object sender, KeyPressEventArgs e) {
 			if ((e.KeyChar >= '0' && e.KeyChar <= '9') || e.KeyChar == 8) {
-				if (txtPhone.Text.Length< 20) {
+				if (txtPhone.Text.Length< 20 || e.KeyChar == 8) {
 					e.Handled = false;
+				} else {
+					e.Handled = true;
 				}
 			} else if (e.KeyChar == '+') {
 				if (txtPhone.Text.Length == 0)

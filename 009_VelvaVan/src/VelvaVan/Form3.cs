@@ -19,13 +19,13 @@ namespace Velvavan
         private SizeF scale;
 
         /// <summary>
-        /// width and height multiply the design coordinates used in Load. Without AutoScroll,
-        /// everything must fit the fixed 240x240 form, with the buttons at 220 design units.
+        /// width and height multiply the design coordinates used in Load and the 240x240 form, so
+        /// the buttons at 220 design units stay on it.
         /// </summary>
         public Form3(float width, float height)
         {
             scale = new SizeF(width, height);
-            this.Size = new Size(240, 240);
+            this.Size = new Size((int)(240 * width), (int)(240 * height));
             this.Load += new EventHandler(Form3_Load);
         }
 
@@ -111,7 +111,7 @@ namespace Velvavan
             txtPort.Size = new Size((int)(60 * scale.Width), (int)(30 * scale.Height));
             txtPort.Location = new Point((int)(90 * scale.Width), (int)(107 * scale.Height));
             txtPort.KeyPress += new KeyPressEventHandler(txtPort_KeyPress);
-            // Five digits allow at most 99999 to reach Convert.ToInt32 on OK.
+            // Five digits allow at most 99999 to reach the port on OK.
             txtPort.MaxLength = 5;
             txtPort.BackColor = this.BackColor;
             txtPort.ForeColor = Color.Black;
@@ -203,11 +203,11 @@ namespace Velvavan
 
         /// <summary>
         /// Only one message shows at a time: username is checked first, then password. On failure
-        /// the form stays open and nothing is saved. Server is not checked. Port must be non-empty
-        /// digits, because an empty box makes Convert.ToInt32 throw FormatException.
+        /// the form stays open and nothing is saved. Server is not checked. Port must be a number.
         /// </summary>
         private void btnOK_Click(object sender, EventArgs e)
         {
+            int port;
             // The username is stored upper-cased, so "bob" is saved as "BOB", while the password
             // is stored exactly as typed.
             if (txtUsername.Text.Length < 1) {
@@ -217,11 +217,15 @@ namespace Velvavan
             {
                 MessageBox.Show("Please enter a valid password!");
             }
+            else if (!Int32.TryParse(txtPort.Text, out port))
+            {
+                MessageBox.Show("Please enter a valid port!");
+            }
             else {
                 ((Form1)Parent).options.Username = txtUsername.Text.ToUpper();
                 ((Form1)Parent).options.Password = txtPassword.Text;
                 ((Form1)Parent).options.Server = txtServer.Text;
-                ((Form1)Parent).options.Port = Convert.ToInt32(txtPort.Text);
+                ((Form1)Parent).options.Port = port;
                 ((Form1)Parent).options.OnlineStatus = (Options.ONLINESTATUS)Convert.ToByte(cbxStatus.SelectedIndex);
                 ((Form1)Parent).options.Save();
                 // Close is reached only after options.Save() returns.

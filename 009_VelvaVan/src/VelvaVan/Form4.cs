@@ -331,9 +331,10 @@ namespace Velvavan
             ((Form1)Parent).options.MGDHCP = chkUseDHCP.Checked;
 
             // Each prompt is prefilled with the stored number. A cancelled prompt returns an empty
-            // string, and that empty string is what gets stored and used.
+            // string: then nothing is stored or sent.
             string myNumber = Microsoft.VisualBasic.Interaction.InputBox("Enter your phone number:", "Velvavan Mobile", ((Form1)Parent).options.MyPhoneNumber, 0, 0);
             string mgNumber = Microsoft.VisualBasic.Interaction.InputBox("Enter Velvavan's phone number:", "Velvavan Mobile", ((Form1)Parent).options.MGPhoneNumber, 0, 0);
+            if (myNumber.Length == 0 || mgNumber.Length == 0) return;
 
             // Fields are joined with ';' in a fixed order, and that position is the only thing
             // that identifies a field. With password "pw", number "N", DHCP on and every address

@@ -95,13 +95,13 @@ namespace Velvavan
         public int Selection
         {
             get { return selection; }
-            // Values below zero clamp to 0, but a value equal to Count is accepted as is and lands
-            // one past the last item; an empty list with a positive value gives -1.
+            // Values below zero clamp to 0 and values from Count up to the last item; an empty
+            // list with a positive value gives -1.
             set
             {
                 if (value < 0)
                     selection = 0;
-                else if (value > data.Count)
+                else if (value >= data.Count)
                     selection = data.Count - 1;
                 else
                     selection = value;

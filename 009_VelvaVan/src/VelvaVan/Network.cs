@@ -70,7 +70,7 @@ namespace Velvavan
 				resp.Close();
 				req.Abort();
 				req = null;
-			}  catch (System.Exception) {}
+			}  catch (System.Exception) { return; }
 			
 			TextWriter tw = null;
 			try {
@@ -92,13 +92,17 @@ namespace Velvavan
 			bool gprs = GPRSConnection.Setup("http://"+ip+"/");
 			
 			if (gprs) {
-				tcp = new TcpClient(this.ip, this.port);
-				stream = tcp.GetStream();
-				netTimer.Enabled = true;
-				byte[] data = new byte[128];
-				this.phase = (uint)UpdatePhase.UPDATEPHASE_REFRESH;
-				data = System.Text.Encoding.ASCII.GetBytes(user + "," + EncodePassword(user,pass) + ",REFRESH"); 
-				stream.Write(data,0,data.Length);
+				try {
+					tcp = new TcpClient(this.ip, this.port);
+					stream = tcp.GetStream();
+					netTimer.Enabled = true;
+					byte[] data = new byte[128];
+					this.phase = (uint)UpdatePhase.UPDATEPHASE_REFRESH;
+					data = System.Text.Encoding.ASCII.GetBytes(user + "," + EncodePassword(user,pass) + ",REFRESH"); 
+					stream.Write(data,0,data.Length);
+				} catch (System.Exception) {
+					CloseConnection();
+				}
 			}
 		}
 
@@ -221,6 +225,7 @@ namespace Velvavan
 
 		private void CloseConnection() {
 			incBuffer = "";
+			netTimeout = 0;
 			netTimer.Enabled = false;
 			if (stream!=null) {
 				stream.Close();

@@ -74,11 +74,10 @@ namespace Velvavan
             get { return selection; }
             set
             {
-                // Values below zero clamp to 0, but a value equal to Count is kept and points one
-                // past the last phone.
+                // Values below zero clamp to 0 and values from Count up to the last phone.
                 if (value < 0)
                     selection = 0;
-                else if (value > data.Count)
+                else if (value >= data.Count)
                     selection = data.Count - 1;
                 else
                     selection = value;
