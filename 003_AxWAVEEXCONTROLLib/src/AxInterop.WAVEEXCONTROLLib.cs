@@ -934,7 +934,7 @@ namespace AxWAVEEXCONTROLLib
 			Type _type;
 			System.Reflection.MethodInfo _meth;
 			bool retVal;
-			_args = new object [1] {"null"};
+			_args = new object [1] {System.Reflection.Missing.Value};
 			_type = typeof(WAVEEXCONTROLLib.IWaveExCtrl);
 			_meth = _type.GetMethod("Record");
 			// Exceptions from the control come back wrapped in TargetInvocationException here,
@@ -965,7 +965,7 @@ namespace AxWAVEEXCONTROLLib
 			Type _type;
 			System.Reflection.MethodInfo _meth;
 			bool retVal;
-			_args = new object [1] {"null"};
+			_args = new object [1] {System.Reflection.Missing.Value};
 			_type = typeof(WAVEEXCONTROLLib.IWaveExCtrl);
 			_meth = _type.GetMethod("Play");
 			// Exceptions from the control arrive wrapped in TargetInvocationException, unlike the

@@ -105,6 +105,8 @@ namespace InstallerDLL
 
 			// Get path to CEAPPMGR
 			RegistryKey appMgrPath = Registry.LocalMachine.OpenSubKey(CEAPPMGR_PATH);
+			// Without the app manager the files stay in the folder and nothing is sent to the device.
+			if (appMgrPath == null) return;
 			// GetValue(null) reads the key's default value, which holds the full path of the app
 			// manager executable.
 			string appPath = (string)appMgrPath.GetValue(null);

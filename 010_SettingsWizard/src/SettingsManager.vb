@@ -121,11 +121,10 @@ Public NotInheritable Class SettingsManager
             ' adds the receive list nodes to the receive list XML
             For i As Integer = 0 To mReceiveList.Count - 1
                 Dim newNode As XmlNode = ReceiveListXml.SelectSingleNode("Root")
-                ' Each number is inserted as raw markup. A character such as < or & makes this
-                ' throw before either file is saved.
+                ' Each number is escaped into the markup, so a character such as < or & stays text.
                 newNode.InnerXml += "<ReceiveLists>" & _
                                         "<UserID>" & "1" & "</UserID>" & _
-                                        "<ReceiveList>" & mReceiveList.Item(i) & "</ReceiveList>" & _
+                                        "<ReceiveList>" & System.Security.SecurityElement.Escape(mReceiveList.Item(i)) & "</ReceiveList>" & _
                                      "</ReceiveLists>"
             Next
 

@@ -32,7 +32,7 @@ Partial Public Class Step5_Add_Numbers_To_recieve_calls
         Next
 
         'If redirectnumber not found in list, put it in the textbox
-        If Not found AndAlso txtAddNumber.Text = String.Empty Then
+        If Not found AndAlso (txtAddNumber.Text = String.Empty OrElse txtAddNumber.Text = TemporaryGenerated) Then
             txtAddNumber.Text = SettingsModel.RedirectNumber
             TemporaryGenerated = SettingsModel.RedirectNumber
         ElseIf txtAddNumber.Text = TemporaryGenerated Then

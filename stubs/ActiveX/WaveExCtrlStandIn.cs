@@ -89,8 +89,8 @@ namespace StandIns
 		public bool IsPlaying { get { return false; } }
 
 		/// <summary>
-		/// Starts recording from the source; the wrapper's parameterless Record passes "null",
-		/// which, like an empty name, saves no file.
+		/// Starts recording from the source; with no file name (the wrapper's parameterless Record)
+		/// it saves no file.
 		/// </summary>
 		public bool Record(string SaveFileName = "")
 		{
@@ -101,7 +101,7 @@ namespace StandIns
 				events.Fire(sink => sink.OnDebug("No record source: " + source, 1));
 				return false;
 			}
-			if (!string.IsNullOrEmpty(SaveFileName) && SaveFileName != "null")
+			if (!string.IsNullOrEmpty(SaveFileName))
 			{
 				saveFile = new BinaryWriter(File.Create(SaveFileName));
 				saveFile.Write(new byte[44]);

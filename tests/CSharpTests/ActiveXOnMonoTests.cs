@@ -16,6 +16,7 @@ namespace CSharpTests
 			string wav = Path.Combine(Path.GetTempPath(), "keys-" + Guid.NewGuid() + ".wav");
 			Tones.WriteDTMF(wav, "7*0#", 44100);
 			Environment.SetEnvironmentVariable("VELVAVAN_WAVEIN_SOURCE", wav);
+			File.Delete("null");
 			string keys = "";
 			using (Form form = new Form())
 			{
@@ -36,6 +37,8 @@ namespace CSharpTests
 				wave.RecordStop();
 				Assert.Equal("7*0#", keys);
 				Assert.Equal("7*0#", decoder.ReceivedDTMFs);
+				// Record() names no file, so none is saved.
+				Assert.False(File.Exists("null"));
 			}
 		}
 

@@ -104,7 +104,10 @@ namespace InstallAssembly
 			delKey = Registry.CurrentUser.OpenSubKey(@"Software\Skype\Phone\UI", true);
 			// The key is never created; if it is absent, nothing changes.
 			if (delKey != null)
+			{
 				delKey.SetValue("APITimeoutDisabled", value, RegistryValueKind.DWord);
+				delKey.Close();
+			}
 		}
 		
 		// Run Setting Wizard

@@ -29,6 +29,7 @@ namespace InstallScript
 			public Int32 dwTimeout;  // the rate at which the window is to be flashed, in milliseconds. If Zero, the function uses the default cursor blink rate.
 		}
 
+		private const Int32 FLASHW_STOP = 0x00000000;
 		private const Int32 FLASHW_CAPTION = 0x00000001;
 		private const Int32 FLASHW_TRAY = 0x00000002;
 		private const Int32 FLASHW_ALL = (FLASHW_CAPTION | FLASHW_TRAY);
@@ -86,7 +87,8 @@ namespace InstallScript
 			// The API requires cbSize to hold the size of the structure.
 			fInfo.cbSize = Convert.ToInt32(Marshal.SizeOf(fInfo));
 			fInfo.hwnd = this.Handle;
-			fInfo.dwFlags = FLASHW_ALL;
+			// A count of 0 stops the flashing.
+			fInfo.dwFlags = FlashCount == 0 ? FLASHW_STOP : FLASHW_ALL;
 			fInfo.uCount = FlashCount;
 			fInfo.dwTimeout = 500;
 
