@@ -9,6 +9,7 @@ the call ends (write_call_output).
 
 Control port ($VELVAVAN_SKYPE_CONTROL_PORT, 27273), for tries, a line each:
   RING handle            the contact calls in
+  CALL handle            the user calls the contact from the client itself
   ANSWER handle          the contact answers the call
   HANGUP handle          the contact hangs up
   CHAT handle text       the contact sends a chat message
@@ -198,6 +199,8 @@ def control(line):
             reply("CALL %d STATUS RINGING" % number)
         elif name in ("ANSWER", "HANGUP") and call_of(words[1]) is not None:
             set_call_status(call_of(words[1]), "INPROGRESS" if name == "ANSWER" else "FINISHED")
+        elif name == "CALL" and len(words) > 1:
+            place_call(words[1])
         elif name == "CHAT" and len(words) > 2:
             number = next(numbers)
             messages[number] = {"PARTNER_HANDLE": words[1], "BODY": words[2], "STATUS": "RECEIVED"}

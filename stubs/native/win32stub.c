@@ -512,6 +512,12 @@ int mixerOpen(int *mixer, unsigned int id, int callback, int instance, int flags
     return MMSYSERR_NOERROR;
 }
 
+int mixerClose(int mixer)
+{
+    char name[32];
+    return mixer < 0 || mixer >= MAX_MIXERS || !mixer_name(mixer, name) ? MMSYSERR_INVALHANDLE : MMSYSERR_NOERROR;
+}
+
 int mixerGetLineInfoA(int mixer, MIXERLINE *line, int flags)
 {
     char name[32];

@@ -38,6 +38,31 @@ Public Class DtmfCommandTests
         keyed("06#")
         Assert.Equal(1, calls.MissedCount)
         Assert.Equal(1, calls.ReceivedCount)
+
+        ' A command that fails, "02" with no call digits, dials nothing.
+        keyed("02#")
+        Assert.Equal(0, calls.DialedCount)
+    End Sub
+
+    <Fact>
+    Public Sub SmsWithThePasswordCallsTheSkypeNameItGivesOrTheSender()
+        Dim main As MainForm = Checkout.MainWindow()
+        main.MyInits.ReadLocalSettings()
+        main.MyInits.Setups.SMSAccessDisable = False
+        main.MyInits.Setups.SMSAccessPassword = "secret"
+        main.mSkype = New Skype.SkypeManager
+        Dim initiator As MainForm.MyInitiators = main.Initiator
+        Dim placed As Queue(Of String) = CType(GetType(Skype.SkypeManager).GetField("skypeUsersQueue", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main.mSkype), Queue(Of String))
+        Dim sms As Action(Of String) = Sub(body) GetType(MainForm).GetMethod("mModem_ModemSMS", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(main, {Nothing, New ModemSMSEventArg(Modem.ModemSMSStateEnum.Unread, body, "+359888123456")})
+
+        sms("secret;0888123456;alice.example")
+        Assert.Equal("alice.example", placed.Dequeue())
+        sms("secret;0888123456;")
+        Assert.Equal("00+359888123456", placed.Dequeue())
+        sms("secret")
+        Assert.Empty(placed)
+        main.MyInits.Setups.SMSAccessDisable = True
+        main.Initiator = initiator
     End Sub
 
 End Class

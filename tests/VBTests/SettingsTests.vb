@@ -63,6 +63,23 @@ Public Class SettingsTests
             settings.ChangeVersion(2)
             Assert.False(inits.Setups.PersonalMode)
             Assert.True(inits.Setups.PBXMode)
+            settings.ChangeVersion(0)
+            Assert.True(inits.Setups.PersonalMode)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OkWithAWrongPinKeepsTheWindowOpenAndSavesNothing()
+        Dim inits As ProgramInits = Model()
+        Checkout.MainWindow().mSkype = New VelvaVan.Skype.SkypeManager
+        Using settings As New frmSettings
+            settings.SetModel(inits)
+            settings.UpdateSettings(inits.Setups)
+            settings.Show()
+            settings.Controls.Find("txtSIMPIN", True)(0).Text = "12a"
+            GetType(frmSettings).GetMethod("btnOK_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(settings, {Nothing, EventArgs.Empty})
+            Assert.NotEqual("12a", inits.Setups.SIMPIN)
+            Assert.True(settings.Visible)
         End Using
     End Sub
 

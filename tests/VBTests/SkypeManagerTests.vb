@@ -59,6 +59,10 @@ Public Class SkypeManagerTests
         Assert.True(StandIn.WaitFor(Function() seen.Count = 5))
         Assert.Equal("in progress carol.example", seen(4))
         mSkype.Control("HANGUP carol.example")
+        ' A call placed in the client itself gets its partner's handle too.
+        mSkype.Control("CALL alice.example")
+        Assert.True(StandIn.WaitFor(Function() manager("alice.example").Id > 0))
+        mSkype.Control("HANGUP alice.example")
 
         mSkype.Control("LOGOUT")
         Assert.True(StandIn.WaitFor(Function() fills = 2))

@@ -43,6 +43,12 @@ Public Class SkypeManagersTests
         Assert.Equal(SkypeOnlineStatus.osAway, alice.OnlineStatus)
         Assert.Equal("bob", contacts.GetHandle(106))
         Assert.Equal("", contacts.GetHandle(107))
+
+        ' Numbers already marked in the list count as used.
+        Dim used As New BitArray(200)
+        used(100) = True
+        used(104) = True
+        Assert.Equal(105, New AscendingAssign(used).NextFree())
     End Sub
 
     <Fact>

@@ -9,6 +9,7 @@ Public Class AscendingAssign
     Private mLastUsed As Integer = 99
     Public Sub New(ByVal List As BitArray)
         mList = List
+        FindLast()
     End Sub
     Public Sub Reset() Implements IAssignAlgorithm.Reset
         mList.SetAll(False)

@@ -111,10 +111,11 @@ Partial Public Class MainForm
         If InStr(e.SMSBody, MyInits.Setups.SMSAccessPassword) = 0 Then Exit Sub 'No password entered
         Dim PasswordAndPhone As String = e.SMSBody.Substring(InStr(e.SMSBody, MyInits.Setups.SMSAccessPassword) - 1)
         Dim ArrayPasswordAndPhone() As String = PasswordAndPhone.Split(";")
+        If ArrayPasswordAndPhone.Length < 2 Then Exit Sub 'No phone after the password
         Dim PassWrd As String = ArrayPasswordAndPhone(0)
         ProtectedPhone = ArrayPasswordAndPhone(1) 'Stores Phone from message, that we have to call
         Dim ProtectedSkypeName As String
-        If ArrayPasswordAndPhone.Length > 3 Then
+        If ArrayPasswordAndPhone.Length > 2 AndAlso ArrayPasswordAndPhone(2) <> "" Then
             ProtectedSkypeName = ArrayPasswordAndPhone(2)
 
         Else

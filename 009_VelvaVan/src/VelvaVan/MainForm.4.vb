@@ -282,6 +282,8 @@ Partial Public Class MainForm
                         IsCommand = True
                 End Select
             Catch ex As Exception
+                ' A command that fails, such as "02" with no call digits, is not dialled.
+                Exit Sub
             End Try
             ' Reached with "" when only "#" was keyed.
             If DTMF = "" Then Exit Sub
@@ -444,10 +446,14 @@ Partial Public Class MainForm
                     If mSkype.skypeUserStatus = SkypeOnlineStatus.osDoNotDisturb Then
                         mSkype.AcceptCall(skypeHandle)
                         mSkype.PlayFileToHandle(skypeHandle, MyPath & "\Sounds\Message.wav")
-                        ' Blocks the UI thread for 15.52 seconds while the greeting plays.
-                        ' Recording starts only after that, and tmrVoiceRecord ends it after 60
-                        ' seconds.
-                        Threading.Thread.Sleep(15520)
+                        ' Waits 15.52 seconds while the greeting plays, with the window's events
+                        ' still handled. Recording starts only after that, and tmrVoiceRecord
+                        ' ends it after 60 seconds.
+                        Dim greetingEnd As Date = Date.Now.AddMilliseconds(15520)
+                        While Date.Now < greetingEnd
+                            Application.DoEvents()
+                            Threading.Thread.Sleep(20)
+                        End While
                         mSkype.WriteFileFromHandle(skypeHandle, MyPath & "\VoiceMail\" & skypeHandle & "-" & Format(Date.Now, "yyyy_MM_dd_hh_mm_ss") & ".wav")
                         tmrVoiceRecord.Interval = 60000
                         tmrVoiceRecord.Enabled = True

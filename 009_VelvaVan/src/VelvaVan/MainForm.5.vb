@@ -76,6 +76,7 @@ Partial Public Class MainForm
             Next
         Catch ex As Exception
             ExeptionLogger("Error Getting Active Calls..." & ex.Message)
+            Exit Sub
         End Try
         ' Blocks the UI thread for COM_PORT_INTERVAL before the rest of the redirect steps run.
         System.Threading.Thread.Sleep(MainForm.COM_PORT_INTERVAL)
@@ -555,6 +556,8 @@ Partial Public Class MainForm
             t.StartInfo.ErrorDialog = False
             t.Start()
         Catch ex As Exception
+            ' No wizard ran, so its exit does not come: the window and the menu item come back now.
+            EnableSetting()
         End Try
     End Sub
 
@@ -592,15 +595,15 @@ Partial Public Class MainForm
             Dim mName As String = myFile.Name.Remove(myFile.Name.LastIndexOf("."), (myFile.Name.Length - myFile.Name.LastIndexOf(".")))
             ' Only files whose base name has "_" followed by exactly five characters are listed,
             ' such as "abc_12345.wav".
-            If Not mName(mName.Length - 6) = "_" Then Continue For
+            If mName.Length < 6 OrElse Not mName(mName.Length - 6) = "_" Then Continue For
             Dim myitem As ListViewItem = lst.Items.Add(mName)
-            ' The "hh" format gives a 12-hour clock. For hours 13 to 23 the hour number is written
-            ' into the pattern itself, so 15:04:09 shows as "15:04:09" and not "03:04:09".
+            ' For hours 13 to 23 the hour number is written into the pattern itself, so 15:04:09
+            ' shows as "15:04:09"; the others take "HH", so 00:04:09 shows as "00:04:09".
             If myFile.CreationTime.TimeOfDay.Hours Mod 24 > 12 Then
                 myitem.SubItems.Add(Format(myFile.CreationTime, "yyyy.MM.dd " & myFile.CreationTime.Hour.ToString() + _
                 ":mm:ss"))
             Else
-                myitem.SubItems.Add(Format(myFile.CreationTime, "yyyy.MM.dd hh:mm:ss"))
+                myitem.SubItems.Add(Format(myFile.CreationTime, "yyyy.MM.dd HH:mm:ss"))
             End If
         Next
         ' This only disables the buttons. Enabling them is done elsewhere, for example in

@@ -111,8 +111,8 @@ Partial Public Class MainForm
 
     End Sub
     Public Sub ChangeVersion(ByVal VersionCode As Integer) Implements ISettingsView.ChangeVersion
-        Select Case VersionCode
-            Case VersionCode And 2
+        Select Case VersionCode And 2
+            Case 2
                 Me.Text = "VelvaVan ™  Pro"
             Case Else
                 Me.Text = "VelvaVan ™  Plus"
@@ -318,6 +318,8 @@ Public Class DeviceMonitor
             ' Passing this window's handle with DEVICE_NOTIFY_WINDOW_HANDLE sends WM_DEVICECHANGE
             ' to this form's WndProc, which is why the class is a Form.
             RegPtr = RegisterDeviceNotification(Me.Handle, DeviceInterfacePtr, DEVICE_NOTIFY_WINDOW_HANDLE)
+            ' The filter is copied by the call, so its memory is released at once.
+            Marshal.FreeHGlobal(DeviceInterfacePtr)
         End Sub
 
         'Listens 4 USB Messages

@@ -258,6 +258,7 @@ Partial Public Class MainForm
 
         Catch ex As Exception
             DebugLogger.ExeptionLogger("Error Getting Active Calls..." & ex.Message)
+            Exit Sub
         End Try
 
 
@@ -336,7 +337,7 @@ Partial Public Class MainForm
         If Initiator <> MyInitiators.ProtectedCall Then
             'One CAll user is connected!
             Try
-                If mSkype.skypeGetCallsByStatus(SkypeCallStatus.scsRinging).Length = 0 Then
+                If mSkype.skypeGetCallsByStatus(SkypeCallStatus.scsInProgress).Length = 0 Then
                     Exit Sub
                 End If
 

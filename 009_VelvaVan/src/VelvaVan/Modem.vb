@@ -207,9 +207,8 @@ Public Class Modem
         ElseIf InStr(Answer, "+CMTI") > 0 Then
 
             MainForm.txtBoxLog.AppendText("SMS Received!")
-            ' The message index follows the storage name. In +CMTI: "SM",3 InStr returns the
-            ' 1-based position p of the S, so the 0-based Substring(p + 3) starts at the "3".
-            Dim SMS_id As String = Trim(Answer.Substring(InStr(Answer, "SM") + 3))
+            ' The message index follows the storage name and its comma: +CMTI: "SM",3 gives 3.
+            Dim SMS_id As String = Trim(Answer.Substring(Answer.LastIndexOf(",") + 1))
             RequestForSMSBody(SMS_id)
 
         ElseIf InStr(Answer, "+CLIP: ") > 0 And mState = ModemState.Ringing Then
@@ -304,7 +303,7 @@ Public Class Modem
 
                 End If
 
-                If InStr(Answer, "+CME ERROR: 10") > 0 Then
+                If Trim(Answer) = "+CME ERROR: 10" Then
 
                     mSIMState = ModemSIMStatusEnum.NoSIM
 

@@ -415,11 +415,14 @@ Public Class ModemPort
             RemoveHandler _serialPort.DataReceived, AddressOf SerialDataReceived
             RemoveHandler _serialPort.ErrorReceived, AddressOf SerialErrorReceived
 
-            ' Errors here are ignored because the port may already be gone after a device loss.
+            ' Errors here are ignored because the port may already be gone after a device loss; the
+            ' port is disposed either way.
             Try
                 _serialPort.DiscardInBuffer()
                 _serialPort.DiscardOutBuffer()
-
+            Catch ex As Exception
+            End Try
+            Try
                 _serialPort.Dispose()
             Catch ex As Exception
             End Try
@@ -515,7 +518,7 @@ Public Class ModemPort
 
             numBytes = _serialPort.BytesToRead
             ReDim byteBuffer(numBytes)
-            _serialPort.Read(byteBuffer, 0, numBytes)
+            numBytes = _serialPort.Read(byteBuffer, 0, numBytes)
 
             ' ASCII decoding turns bytes above 127 into "?".
             sInput = System.Text.Encoding.ASCII.GetString(byteBuffer, 0, numBytes)
@@ -538,10 +541,10 @@ Public Class ModemPort
         LastProcessedChar = 0
         iAsc = 0
 
-        ' A chunk that begins with CR LF or LF resets the buffer, so unterminated text held from
-        ' the previous read is dropped. It also strips an LF whose CR arrived in the previous
-        ' read, keeping it out of the next line.
-        If sInput.StartsWith(vbCr & vbLf) Then
+        ' A chunk that begins with CR LF while no text is held, or with LF, resets the buffer. It
+        ' also strips an LF whose CR arrived in the previous read, keeping it out of the next
+        ' line. A CR LF after held text ends that text, and the loop below posts it as a line.
+        If sInput.StartsWith(vbCr & vbLf) AndAlso ModemData.Length = 0 Then
             ModemData.Remove(0, ModemData.ToString.Length)
             ModemData.Append(sInput, 2, sInput.Length - 2)
         ElseIf sInput.StartsWith(vbLf) Then

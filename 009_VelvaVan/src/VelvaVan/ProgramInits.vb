@@ -359,7 +359,7 @@ Public Class ProgramInits
                 ' Writing stops at the first Nothing, so numbers placed after an empty slot are
                 ' never saved.
                 If CurrentList Is Nothing Then Exit For
-                RawXml &= "<ReceiveLists><UserID>1</UserID><ReceiveList>" & CurrentList & "</ReceiveList></ReceiveLists>"
+                RawXml &= "<ReceiveLists><UserID>1</UserID><ReceiveList>" & ReplaceEscapeSymbols(CurrentList) & "</ReceiveList></ReceiveLists>"
             Next
 
             RawXml &= "</Root>"
@@ -873,6 +873,7 @@ Public Class ProgramInits
         RemoveHandler statusesWS.UpdateContactsStatusesCompleted, New mserverStatusesWS.UpdateContactsStatusesCompletedEventHandler(AddressOf WS_UpdateStatusesCompleted)
         Try
             If Not (args.Result = mserverStatusesWS.SettingsErrors.NO_ERROR) Then
+                settingsErrorCode = CType(args.Result, mserverSettingsWS.SettingsErrors)
             End If
         Catch Exp As Exception
             ' Failures from the statuses and contacts services also set the shared settings error
@@ -931,6 +932,7 @@ Public Class ProgramInits
         RemoveHandler contactsWS.GenerateContactsFileCompleted, New mserverContactsWS.GenerateContactsFileCompletedEventHandler(AddressOf WS_GenerateContactsFileCompleted)
         Try
             If Not (args.Result = mserverContactsWS.SettingsErrors.NO_ERROR) Then
+                settingsErrorCode = CType(args.Result, mserverSettingsWS.SettingsErrors)
             End If
         Catch Exp As Exception
             settingsErrorCode = mserverSettingsWS.SettingsErrors.EXCEPTION
@@ -1025,12 +1027,13 @@ Public Class ProgramInits
         ' if the Web is not disabled then update on the Web
         '
         If Setups.DisableWeb = False Then
-            UpdateWebSettings()
+            ' The proxy is set first, so the upload goes through the new one.
             If Setups.UsingProxy Then
                 SetProxy(Setups.PUserName, Setups.PPassword, Setups.HostName, Setups.PortNumber)
             Else
                 RemoveProxy()
             End If
+            UpdateWebSettings()
         End If
     End Sub
 

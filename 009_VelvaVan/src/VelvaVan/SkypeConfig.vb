@@ -54,8 +54,7 @@ Module SkypeConfig
                 m_nodelist = m_xmld.SelectNodes(Left(ConfigNode, position(k - 1) - 1))
                 For Each m_node In m_nodelist
                     node = m_xmld.CreateElement(Right(ConfigNode, Len(ConfigNode) - position(k - 1)))
-                    ' Gives the new element an empty text child, so the value write below has a
-                    ' first child to set.
+                    ' Starts the new element empty; its value is written below.
                     node.InnerText = ""
                     m_node.AppendChild(node)
                 Next m_node
@@ -63,7 +62,7 @@ Module SkypeConfig
 
             m_nodelist = m_xmld.SelectNodes(ConfigNode)
             For Each m_node In m_nodelist
-                m_node.ChildNodes.Item(0).InnerText = NodeValue
+                m_node.InnerText = NodeValue
             Next m_node
         Catch ex As Exception
         End Try

@@ -224,6 +224,8 @@ Public Class Sound
                 <MarshalAs(UnmanagedType.U4)> ByVal uMxId As Integer, ByVal dwCallback As Integer, _
                 ByVal dwInstance As Integer, ByVal fdwOpen As Integer) As Integer
 
+    Private Declare Function mixerClose Lib "winmm.dll" (<MarshalAs(UnmanagedType.I4)> ByVal hmx As Integer) As Integer
+
     Declare Function waveInOpen Lib "winmm.dll" (ByRef lphWaveIn As IntPtr, uDeviceID As IntPtr, ByRef lpFormat As WaveFormatEx, dwCallback As IntPtr, dwInstance As IntPtr, dwFlags As Integer) As Integer
 
     ''' <summary>
@@ -299,14 +301,16 @@ Public Class Sound
 
         ' For the wave-in destination, GetVolumeControl moves to that destination's microphone
         ' source line, so this sets the microphone's recording level.
-        GetVolumeControl(hmixer, MIXERLINE_COMPONENTTYPE_DST_WAVEIN, _
-                        MIXERCONTROL_CONTROLTYPE_VOLUME, mxc)
+        ' Without the control nothing is set.
+        If Not GetVolumeControl(hmixer, MIXERLINE_COMPONENTTYPE_DST_WAVEIN, _
+                        MIXERCONTROL_CONTROLTYPE_VOLUME, mxc) Then mixerClose(hmixer) : Exit Sub
 
         ' Level is a percentage of the control's maximum, used as given; e.g. lMaximum 65535 and
         ' Level 50 give CInt(32767.5), which rounds to 32768.
         volume = CInt(mxc.lMaximum * (Level / 100))
 
         SetVolumeControl(hmixer, mxc, volume)
+        mixerClose(hmixer)
 
     End Sub
 
@@ -333,12 +337,13 @@ Public Class Sound
             Exit Sub
         End If
 
-        GetVolumeControl(hmixer, MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, _
-                        MIXERCONTROL_CONTROLTYPE_VOLUME, mxc)
+        If Not GetVolumeControl(hmixer, MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, _
+                        MIXERCONTROL_CONTROLTYPE_VOLUME, mxc) Then mixerClose(hmixer) : Exit Sub
 
         volume = CInt(mxc.lMaximum * (Level / 100))
 
         SetVolumeControl(hmixer, mxc, volume)
+        mixerClose(hmixer)
 
     End Sub
 
@@ -366,8 +371,8 @@ Public Class Sound
             Exit Sub
         End If
 
-        GetVolumeControl(hmixer, MIXERLINE_COMPONENTTYPE_SRC_MICROPHONE, _
-                        MIXERCONTROL_CONTROLTYPE_MUTE, mxc)
+        If Not GetVolumeControl(hmixer, MIXERLINE_COMPONENTTYPE_SRC_MICROPHONE, _
+                        MIXERCONTROL_CONTROLTYPE_MUTE, mxc) Then mixerClose(hmixer) : Exit Sub
 
         ' The mute control is boolean: 1 mutes and 0 unmutes.
         If boolMute = True Then
@@ -376,6 +381,7 @@ Public Class Sound
             volume = 0
         End If
         SetVolumeControl(hmixer, mxc, volume)
+        mixerClose(hmixer)
 
 
     End Sub
@@ -407,6 +413,7 @@ Public Class Sound
                 mxl.cbStruct = Marshal.SizeOf(mxl)
                 mxl.dwComponentType = componentType
                 hstatus = mixerGetLineInfo(hmixer, mxl, MIXER_GETLINEINFOF_COMPONENTTYPE)
+                mixerClose(hmixer)
 
                 If (InStr(mxl.Target.szPname, AudioDeviceToFind, CompareMethod.Text)) Then
                     USBAudioName = mxl.Target.szPname

@@ -109,6 +109,7 @@ Public Class TrayNotifier
         ' Disposes TrayIcon even when it came from the caller through a constructor.
         If disposing Then
             Me.tmrFlick.Dispose()
+            Me.tmrTimeOut.Dispose()
             Me.TrayIcon.Dispose()
         End If
     End Sub

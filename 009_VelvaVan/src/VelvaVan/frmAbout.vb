@@ -22,6 +22,7 @@ Public Class frmAbout
             Dim g As Graphics = Graphics.FromImage(MyBitmap)
             g.DrawImage(My.Resources.about, 0, 0)
             g.DrawString("Ver. " + My.Application.Info.Version.Major.ToString + "." + My.Application.Info.Version.Minor.ToString + "." + My.Application.Info.Version.Build.ToString + ".c", New Font("Tahoma", 10, FontStyle.Bold), New SolidBrush(Color.FromArgb(31, 40, 44)), 205, 267)
+            g.Dispose()
             SetBitmap(MyBitmap)
             ' Mono paints the form over what the layered window shows: the form shows the bitmap.
             Me.BackgroundImage = MyBitmap

@@ -246,11 +246,10 @@ Namespace VelvaVan
 
         Public Sub ChangeVersion(ByVal VersionCode As Integer) _
         Implements ISettingsView.ChangeVersion
-            Select Case VersionCode
-                ' This case compares VersionCode with VersionCode And 2, so it matches only when
-                ' the two are equal. 0 and 2 take this branch, while 3 or 6 (where And 2 gives 2)
-                ' fall to Case Else.
-                Case VersionCode And 2
+            Select Case VersionCode And 2
+                ' Codes with bit value 2 set, such as 2, 3 or 6, take this branch; the others, 0
+                ' among them, fall to Case Else.
+                Case 2
                     ' Restores the settings saved by Case Else below, unless personal mode is
                     ' selected.
                     If Not rbPersonalMode.Checked Then mModel.SetMemento(verSettingsCaretaker.Memento)
@@ -275,9 +274,11 @@ Namespace VelvaVan
         End Sub
 
         Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-            ' An enabled Apply button means there are unapplied edits. This calls ApplyChanges
-            ' directly rather than going through btnApply_Click.
-            If btnApply.Enabled Then ApplyChanges()
+            ' An enabled Apply button means there are unapplied edits. They go through Apply's
+            ' checks, and the window stays open while Apply is still on, that is, when a check
+            ' failed.
+            If btnApply.Enabled Then btnApply_Click(sender, e)
+            If btnApply.Enabled Then Exit Sub
             Me.Close()
         End Sub
 
@@ -674,6 +675,7 @@ Namespace VelvaVan
                 Dim pbxName As TextBox = panelPBXMode.Controls("tbPBXName" + index.ToString)
                 pbxName.Text = String.Empty
                 phone.Text = String.Empty
+                CType(panelPBXMode.Controls("chbMyPhoneIsSmart" + index.ToString), CheckBox).Checked = False
                 phone = Nothing
                 pbxName = Nothing
             Next

@@ -548,9 +548,8 @@ Public Class SkypeManager
     Private Sub SkypeRespondManager(ByVal message As String) Handles Communicator.InnerMessage
         RaiseEvent skypeRespond(message)
 
-        ' InStr matches PONG anywhere in the message. Any such message only refills the ping
-        ' budget and is not parsed further.
-        If (InStr(message, "PONG")) > 0 Then
+        ' The PONG reply only refills the ping budget and is not parsed further.
+        If message = "PONG" Then
             PingToLost = 3
             Exit Sub
         End If
@@ -598,8 +597,9 @@ Public Class SkypeManager
                 Exit Sub
             End If
 
-            ' For calls this client placed (sctMine), the handle is already known. Other calls are
-            ' identified only when the PARTNER_HANDLE reply arrives.
+            ' For calls this program placed (sctMine), the handle is already known. Other calls,
+            ' and one placed in the client itself (its handle still empty), are identified when
+            ' the PARTNER_HANDLE reply arrives.
             pattern = "CALL (?<call_ID>[0-9]+) STATUS RINGING"
             match = Regex.Match(message, pattern)
             If match.Success Then
@@ -610,7 +610,7 @@ Public Class SkypeManager
                     currentCall = skypeActiveCallsHash(currentCallID)
                     'Impidiendo que se muestre en el loguin,
                     'el partner handle de la skype del PC donde esta el ejecutable...
-                    If currentCall.Type = SkypeCallType.sctMine Then Exit Sub
+                    If currentCall.Type = SkypeCallType.sctMine AndAlso currentCall.PartnerHandle <> String.Empty Then Exit Sub
                 End If
                 SendCommand("GET CALL " & currentCallID.ToString & " PARTNER_HANDLE")
                 Exit Sub
@@ -1076,6 +1076,7 @@ Public Class SkypeManager
             cds.lpData = pLocal
 
             lResult = SendMessage(HWND_BROADCAST, WM_SKYPECONTROLAPIDISCOVER, Me.Handle.ToInt32(), cds)
+            Marshal.FreeHGlobal(pLocal)
             If lResult = WM_FAILURE Then
                 Return False
             Else
@@ -1111,9 +1112,10 @@ Public Class SkypeManager
                 cds.lpData = pLocal
 
                 ' Nothing is sent until an attach success has supplied Skype's window handle.
-                If skypeHandler = 0 Then Return SkypeConSendResult.scsrAPINotConnected
+                If skypeHandler = 0 Then Marshal.FreeHGlobal(pLocal) : Return SkypeConSendResult.scsrAPINotConnected
                 ' Send the message
                 lResult = SendMessage(skypeHandler, WM_COPYDATA, Me.Handle.ToInt32, cds)
+                Marshal.FreeHGlobal(pLocal)
                 If lResult = 0 Then
                     Return SkypeConSendResult.scsrSendFailed
                 End If
