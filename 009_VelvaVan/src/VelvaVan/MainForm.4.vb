@@ -446,14 +446,10 @@ Partial Public Class MainForm
                     If mSkype.skypeUserStatus = SkypeOnlineStatus.osDoNotDisturb Then
                         mSkype.AcceptCall(skypeHandle)
                         mSkype.PlayFileToHandle(skypeHandle, MyPath & "\Sounds\Message.wav")
-                        ' Waits 15.52 seconds while the greeting plays, with the window's events
-                        ' still handled. Recording starts only after that, and tmrVoiceRecord
-                        ' ends it after 60 seconds.
-                        Dim greetingEnd As Date = Date.Now.AddMilliseconds(15520)
-                        While Date.Now < greetingEnd
-                            Application.DoEvents()
-                            Threading.Thread.Sleep(20)
-                        End While
+                        ' Blocks the UI thread for 15.52 seconds while the greeting plays.
+                        ' Recording starts only after that, and tmrVoiceRecord ends it after 60
+                        ' seconds.
+                        Threading.Thread.Sleep(15520)
                         mSkype.WriteFileFromHandle(skypeHandle, MyPath & "\VoiceMail\" & skypeHandle & "-" & Format(Date.Now, "yyyy_MM_dd_hh_mm_ss") & ".wav")
                         tmrVoiceRecord.Interval = 60000
                         tmrVoiceRecord.Enabled = True
