@@ -1,6 +1,5 @@
 using System;
 using System.ComponentModel;
-using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 using System.Runtime.InteropServices.ComTypes;
 using System.Windows.Forms;
@@ -22,12 +21,6 @@ namespace AxSPECTRUMVIEWLib
 		private SPECTRUMVIEWLib.ISpectrumView ocx = null;
 		private AxSpectrumViewEventMulticaster eventMulticaster = null;
 		private AxHost.ConnectionPointCookie cookie = null;
-		private _ISpectrumViewEvents_OnLButtonDownEventHandler AxSpectrumViewEvent_OnLButtonDownEvent;
-		private _ISpectrumViewEvents_OnLButtonUpEventHandler AxSpectrumViewEvent_OnLButtonUpEvent;
-		private _ISpectrumViewEvents_OnMouseMoveEventHandler AxSpectrumViewEvent_OnMouseMoveEvent;
-		private _ISpectrumViewEvents_OnRButtonDownEventHandler AxSpectrumViewEvent_OnRButtonDownEvent;
-		private _ISpectrumViewEvents_OnRButtonUpEventHandler AxSpectrumViewEvent_OnRButtonUpEvent;
-		private _ISpectrumViewEvents_OnPeakEventHandler AxSpectrumViewEvent_OnPeakEvent;
 
 		/// <summary>
 		/// AxHost creates the ActiveX control from this class id. Off Windows no ActiveX host
@@ -41,89 +34,12 @@ namespace AxSPECTRUMVIEWLib
 			}
 		}
 
-		public event _ISpectrumViewEvents_OnLButtonDownEventHandler OnLButtonDown
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxSpectrumViewEvent_OnLButtonDownEvent = (_ISpectrumViewEvents_OnLButtonDownEventHandler) Delegate.Combine(AxSpectrumViewEvent_OnLButtonDownEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxSpectrumViewEvent_OnLButtonDownEvent = (_ISpectrumViewEvents_OnLButtonDownEventHandler) Delegate.Remove(AxSpectrumViewEvent_OnLButtonDownEvent, value);
-			}
-		}
-
-		public event _ISpectrumViewEvents_OnLButtonUpEventHandler OnLButtonUp
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxSpectrumViewEvent_OnLButtonUpEvent = (_ISpectrumViewEvents_OnLButtonUpEventHandler) Delegate.Combine(AxSpectrumViewEvent_OnLButtonUpEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxSpectrumViewEvent_OnLButtonUpEvent = (_ISpectrumViewEvents_OnLButtonUpEventHandler) Delegate.Remove(AxSpectrumViewEvent_OnLButtonUpEvent, value);
-			}
-		}
-
-		public event _ISpectrumViewEvents_OnMouseMoveEventHandler OnMouseMove
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxSpectrumViewEvent_OnMouseMoveEvent = (_ISpectrumViewEvents_OnMouseMoveEventHandler) Delegate.Combine(AxSpectrumViewEvent_OnMouseMoveEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxSpectrumViewEvent_OnMouseMoveEvent = (_ISpectrumViewEvents_OnMouseMoveEventHandler) Delegate.Remove(AxSpectrumViewEvent_OnMouseMoveEvent, value);
-			}
-		}
-
-		public event _ISpectrumViewEvents_OnRButtonDownEventHandler OnRButtonDown
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxSpectrumViewEvent_OnRButtonDownEvent = (_ISpectrumViewEvents_OnRButtonDownEventHandler) Delegate.Combine(AxSpectrumViewEvent_OnRButtonDownEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxSpectrumViewEvent_OnRButtonDownEvent = (_ISpectrumViewEvents_OnRButtonDownEventHandler) Delegate.Remove(AxSpectrumViewEvent_OnRButtonDownEvent, value);
-			}
-		}
-
-		public event _ISpectrumViewEvents_OnRButtonUpEventHandler OnRButtonUp
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxSpectrumViewEvent_OnRButtonUpEvent = (_ISpectrumViewEvents_OnRButtonUpEventHandler) Delegate.Combine(AxSpectrumViewEvent_OnRButtonUpEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxSpectrumViewEvent_OnRButtonUpEvent = (_ISpectrumViewEvents_OnRButtonUpEventHandler) Delegate.Remove(AxSpectrumViewEvent_OnRButtonUpEvent, value);
-			}
-		}
-
-		public event _ISpectrumViewEvents_OnPeakEventHandler OnPeak
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxSpectrumViewEvent_OnPeakEvent = (_ISpectrumViewEvents_OnPeakEventHandler) Delegate.Combine(AxSpectrumViewEvent_OnPeakEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxSpectrumViewEvent_OnPeakEvent = (_ISpectrumViewEvents_OnPeakEventHandler) Delegate.Remove(AxSpectrumViewEvent_OnPeakEvent, value);
-			}
-		}
+		public event _ISpectrumViewEvents_OnLButtonDownEventHandler OnLButtonDown;
+		public event _ISpectrumViewEvents_OnLButtonUpEventHandler OnLButtonUp;
+		public event _ISpectrumViewEvents_OnMouseMoveEventHandler OnMouseMove;
+		public event _ISpectrumViewEvents_OnRButtonDownEventHandler OnRButtonDown;
+		public event _ISpectrumViewEvents_OnRButtonUpEventHandler OnRButtonUp;
+		public event _ISpectrumViewEvents_OnPeakEventHandler OnPeak;
 
 		public virtual int DrawEx(object waveBuffer)
 		{
@@ -131,8 +47,7 @@ namespace AxSPECTRUMVIEWLib
 			{
 				throw new InvalidActiveXStateException("DrawEx", ActiveXInvokeKind.MethodInvoke);
 			}
-			int _retVal = ocx.DrawEx(waveBuffer);
-			return _retVal;
+			return ocx.DrawEx(waveBuffer);
 		}
 
 		public virtual void Clear()
@@ -192,49 +107,49 @@ namespace AxSPECTRUMVIEWLib
 
 		internal void RaiseOnOnLButtonDown(Object sender, _ISpectrumViewEvents_OnLButtonDownEvent e)
 		{
-			if (AxSpectrumViewEvent_OnLButtonDownEvent != null)
+			if (OnLButtonDown != null)
 			{
-				AxSpectrumViewEvent_OnLButtonDownEvent(sender, e);
+				OnLButtonDown(sender, e);
 			}
 		}
 
 		internal void RaiseOnOnLButtonUp(Object sender, _ISpectrumViewEvents_OnLButtonUpEvent e)
 		{
-			if (AxSpectrumViewEvent_OnLButtonUpEvent != null)
+			if (OnLButtonUp != null)
 			{
-				AxSpectrumViewEvent_OnLButtonUpEvent(sender, e);
+				OnLButtonUp(sender, e);
 			}
 		}
 
 		internal void RaiseOnOnMouseMove(Object sender, _ISpectrumViewEvents_OnMouseMoveEvent e)
 		{
-			if (AxSpectrumViewEvent_OnMouseMoveEvent != null)
+			if (OnMouseMove != null)
 			{
-				AxSpectrumViewEvent_OnMouseMoveEvent(sender, e);
+				OnMouseMove(sender, e);
 			}
 		}
 
 		internal void RaiseOnOnRButtonDown(Object sender, _ISpectrumViewEvents_OnRButtonDownEvent e)
 		{
-			if (AxSpectrumViewEvent_OnRButtonDownEvent != null)
+			if (OnRButtonDown != null)
 			{
-				AxSpectrumViewEvent_OnRButtonDownEvent(sender, e);
+				OnRButtonDown(sender, e);
 			}
 		}
 
 		internal void RaiseOnOnRButtonUp(Object sender, _ISpectrumViewEvents_OnRButtonUpEvent e)
 		{
-			if (AxSpectrumViewEvent_OnRButtonUpEvent != null)
+			if (OnRButtonUp != null)
 			{
-				AxSpectrumViewEvent_OnRButtonUpEvent(sender, e);
+				OnRButtonUp(sender, e);
 			}
 		}
 
 		internal void RaiseOnOnPeak(Object sender, _ISpectrumViewEvents_OnPeakEvent e)
 		{
-			if (AxSpectrumViewEvent_OnPeakEvent != null)
+			if (OnPeak != null)
 			{
-				AxSpectrumViewEvent_OnPeakEvent(sender, e);
+				OnPeak(sender, e);
 			}
 		}
 
