@@ -1,6 +1,5 @@
 using System;
 using System.ComponentModel;
-using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 using System.Runtime.InteropServices.ComTypes;
 using System.Windows.Forms;
@@ -22,19 +21,6 @@ namespace AxTONEDECODERLib
 		private TONEDECODERLib.IPhoneToneDecoder ocx = null;
 		private AxPhoneToneDecoderEventMulticaster eventMulticaster = null;
 		private AxHost.ConnectionPointCookie cookie = null;
-		private _IPhoneToneDecoderEvents_OnDTMFEventHandler AxPhoneToneDecoderEvent_OnDTMFEvent;
-		private _IPhoneToneDecoderEvents_OnSilenceStartEventHandler AxPhoneToneDecoderEvent_OnSilenceStartEvent;
-		private _IPhoneToneDecoderEvents_OnSilenceEndEventHandler AxPhoneToneDecoderEvent_OnSilenceEndEvent;
-		private _IPhoneToneDecoderEvents_OnFrequencyDetectedEventHandler AxPhoneToneDecoderEvent_OnFrequencyDetectedEvent;
-		private EventHandler AxPhoneToneDecoderEvent_OnSpectrumDataEvent;
-		private _IPhoneToneDecoderEvents_OnTTYEventHandler AxPhoneToneDecoderEvent_OnTTYEvent;
-		private _IPhoneToneDecoderEvents_OnCallerIDEventHandler AxPhoneToneDecoderEvent_OnCallerIDEvent;
-		private _IPhoneToneDecoderEvents_OnDebugEventHandler AxPhoneToneDecoderEvent_OnDebugEvent;
-		private _IPhoneToneDecoderEvents_OnToneDetectedEventHandler AxPhoneToneDecoderEvent_OnToneDetectedEvent;
-		private _IPhoneToneDecoderEvents_OnMFEventHandler AxPhoneToneDecoderEvent_OnMFEvent;
-		private _IPhoneToneDecoderEvents_OnPagingEventHandler AxPhoneToneDecoderEvent_OnPagingEvent;
-		private _IPhoneToneDecoderEvents_OnSAMEEventHandler AxPhoneToneDecoderEvent_OnSAMEEvent;
-		private _IPhoneToneDecoderEvents_OnVMWIEventHandler AxPhoneToneDecoderEvent_OnVMWIEvent;
 
 		/// <summary>
 		/// AxHost creates the ActiveX control from this class id. Off Windows no ActiveX host
@@ -229,187 +215,19 @@ namespace AxTONEDECODERLib
 			}
 		}
 
-		public event _IPhoneToneDecoderEvents_OnDTMFEventHandler OnDTMF
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxPhoneToneDecoderEvent_OnDTMFEvent = (_IPhoneToneDecoderEvents_OnDTMFEventHandler) Delegate.Combine(AxPhoneToneDecoderEvent_OnDTMFEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxPhoneToneDecoderEvent_OnDTMFEvent = (_IPhoneToneDecoderEvents_OnDTMFEventHandler) Delegate.Remove(AxPhoneToneDecoderEvent_OnDTMFEvent, value);
-			}
-		}
-
-		public event _IPhoneToneDecoderEvents_OnSilenceStartEventHandler OnSilenceStart
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxPhoneToneDecoderEvent_OnSilenceStartEvent = (_IPhoneToneDecoderEvents_OnSilenceStartEventHandler) Delegate.Combine(AxPhoneToneDecoderEvent_OnSilenceStartEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxPhoneToneDecoderEvent_OnSilenceStartEvent = (_IPhoneToneDecoderEvents_OnSilenceStartEventHandler) Delegate.Remove(AxPhoneToneDecoderEvent_OnSilenceStartEvent, value);
-			}
-		}
-
-		public event _IPhoneToneDecoderEvents_OnSilenceEndEventHandler OnSilenceEnd
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxPhoneToneDecoderEvent_OnSilenceEndEvent = (_IPhoneToneDecoderEvents_OnSilenceEndEventHandler) Delegate.Combine(AxPhoneToneDecoderEvent_OnSilenceEndEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxPhoneToneDecoderEvent_OnSilenceEndEvent = (_IPhoneToneDecoderEvents_OnSilenceEndEventHandler) Delegate.Remove(AxPhoneToneDecoderEvent_OnSilenceEndEvent, value);
-			}
-		}
-
-		public event _IPhoneToneDecoderEvents_OnFrequencyDetectedEventHandler OnFrequencyDetected
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxPhoneToneDecoderEvent_OnFrequencyDetectedEvent = (_IPhoneToneDecoderEvents_OnFrequencyDetectedEventHandler) Delegate.Combine(AxPhoneToneDecoderEvent_OnFrequencyDetectedEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxPhoneToneDecoderEvent_OnFrequencyDetectedEvent = (_IPhoneToneDecoderEvents_OnFrequencyDetectedEventHandler) Delegate.Remove(AxPhoneToneDecoderEvent_OnFrequencyDetectedEvent, value);
-			}
-		}
-
-		public event EventHandler OnSpectrumData
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxPhoneToneDecoderEvent_OnSpectrumDataEvent = (EventHandler) Delegate.Combine(AxPhoneToneDecoderEvent_OnSpectrumDataEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxPhoneToneDecoderEvent_OnSpectrumDataEvent = (EventHandler) Delegate.Remove(AxPhoneToneDecoderEvent_OnSpectrumDataEvent, value);
-			}
-		}
-
-		public event _IPhoneToneDecoderEvents_OnTTYEventHandler OnTTY
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxPhoneToneDecoderEvent_OnTTYEvent = (_IPhoneToneDecoderEvents_OnTTYEventHandler) Delegate.Combine(AxPhoneToneDecoderEvent_OnTTYEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxPhoneToneDecoderEvent_OnTTYEvent = (_IPhoneToneDecoderEvents_OnTTYEventHandler) Delegate.Remove(AxPhoneToneDecoderEvent_OnTTYEvent, value);
-			}
-		}
-
-		public event _IPhoneToneDecoderEvents_OnCallerIDEventHandler OnCallerID
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxPhoneToneDecoderEvent_OnCallerIDEvent = (_IPhoneToneDecoderEvents_OnCallerIDEventHandler) Delegate.Combine(AxPhoneToneDecoderEvent_OnCallerIDEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxPhoneToneDecoderEvent_OnCallerIDEvent = (_IPhoneToneDecoderEvents_OnCallerIDEventHandler) Delegate.Remove(AxPhoneToneDecoderEvent_OnCallerIDEvent, value);
-			}
-		}
-
-		public event _IPhoneToneDecoderEvents_OnDebugEventHandler OnDebug
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxPhoneToneDecoderEvent_OnDebugEvent = (_IPhoneToneDecoderEvents_OnDebugEventHandler) Delegate.Combine(AxPhoneToneDecoderEvent_OnDebugEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxPhoneToneDecoderEvent_OnDebugEvent = (_IPhoneToneDecoderEvents_OnDebugEventHandler) Delegate.Remove(AxPhoneToneDecoderEvent_OnDebugEvent, value);
-			}
-		}
-
-		public event _IPhoneToneDecoderEvents_OnToneDetectedEventHandler OnToneDetected
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxPhoneToneDecoderEvent_OnToneDetectedEvent = (_IPhoneToneDecoderEvents_OnToneDetectedEventHandler) Delegate.Combine(AxPhoneToneDecoderEvent_OnToneDetectedEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxPhoneToneDecoderEvent_OnToneDetectedEvent = (_IPhoneToneDecoderEvents_OnToneDetectedEventHandler) Delegate.Remove(AxPhoneToneDecoderEvent_OnToneDetectedEvent, value);
-			}
-		}
-
-		public event _IPhoneToneDecoderEvents_OnMFEventHandler OnMF
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxPhoneToneDecoderEvent_OnMFEvent = (_IPhoneToneDecoderEvents_OnMFEventHandler) Delegate.Combine(AxPhoneToneDecoderEvent_OnMFEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxPhoneToneDecoderEvent_OnMFEvent = (_IPhoneToneDecoderEvents_OnMFEventHandler) Delegate.Remove(AxPhoneToneDecoderEvent_OnMFEvent, value);
-			}
-		}
-
-		public event _IPhoneToneDecoderEvents_OnPagingEventHandler OnPaging
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxPhoneToneDecoderEvent_OnPagingEvent = (_IPhoneToneDecoderEvents_OnPagingEventHandler) Delegate.Combine(AxPhoneToneDecoderEvent_OnPagingEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxPhoneToneDecoderEvent_OnPagingEvent = (_IPhoneToneDecoderEvents_OnPagingEventHandler) Delegate.Remove(AxPhoneToneDecoderEvent_OnPagingEvent, value);
-			}
-		}
-
-		public event _IPhoneToneDecoderEvents_OnSAMEEventHandler OnSAME
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxPhoneToneDecoderEvent_OnSAMEEvent = (_IPhoneToneDecoderEvents_OnSAMEEventHandler) Delegate.Combine(AxPhoneToneDecoderEvent_OnSAMEEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxPhoneToneDecoderEvent_OnSAMEEvent = (_IPhoneToneDecoderEvents_OnSAMEEventHandler) Delegate.Remove(AxPhoneToneDecoderEvent_OnSAMEEvent, value);
-			}
-		}
-
-		public event _IPhoneToneDecoderEvents_OnVMWIEventHandler OnVMWI
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxPhoneToneDecoderEvent_OnVMWIEvent = (_IPhoneToneDecoderEvents_OnVMWIEventHandler) Delegate.Combine(AxPhoneToneDecoderEvent_OnVMWIEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxPhoneToneDecoderEvent_OnVMWIEvent = (_IPhoneToneDecoderEvents_OnVMWIEventHandler) Delegate.Remove(AxPhoneToneDecoderEvent_OnVMWIEvent, value);
-			}
-		}
+		public event _IPhoneToneDecoderEvents_OnDTMFEventHandler OnDTMF;
+		public event _IPhoneToneDecoderEvents_OnSilenceStartEventHandler OnSilenceStart;
+		public event _IPhoneToneDecoderEvents_OnSilenceEndEventHandler OnSilenceEnd;
+		public event _IPhoneToneDecoderEvents_OnFrequencyDetectedEventHandler OnFrequencyDetected;
+		public event EventHandler OnSpectrumData;
+		public event _IPhoneToneDecoderEvents_OnTTYEventHandler OnTTY;
+		public event _IPhoneToneDecoderEvents_OnCallerIDEventHandler OnCallerID;
+		public event _IPhoneToneDecoderEvents_OnDebugEventHandler OnDebug;
+		public event _IPhoneToneDecoderEvents_OnToneDetectedEventHandler OnToneDetected;
+		public event _IPhoneToneDecoderEvents_OnMFEventHandler OnMF;
+		public event _IPhoneToneDecoderEvents_OnPagingEventHandler OnPaging;
+		public event _IPhoneToneDecoderEvents_OnSAMEEventHandler OnSAME;
+		public event _IPhoneToneDecoderEvents_OnVMWIEventHandler OnVMWI;
 
 		protected override void CreateSink()
 		{
@@ -450,105 +268,105 @@ namespace AxTONEDECODERLib
 
 		internal void RaiseOnOnDTMF(Object sender, _IPhoneToneDecoderEvents_OnDTMFEvent e)
 		{
-			if (AxPhoneToneDecoderEvent_OnDTMFEvent != null)
+			if (OnDTMF != null)
 			{
-				AxPhoneToneDecoderEvent_OnDTMFEvent(sender, e);
+				OnDTMF(sender, e);
 			}
 		}
 
 		internal void RaiseOnOnSilenceStart(Object sender, _IPhoneToneDecoderEvents_OnSilenceStartEvent e)
 		{
-			if (AxPhoneToneDecoderEvent_OnSilenceStartEvent != null)
+			if (OnSilenceStart != null)
 			{
-				AxPhoneToneDecoderEvent_OnSilenceStartEvent(sender, e);
+				OnSilenceStart(sender, e);
 			}
 		}
 
 		internal void RaiseOnOnSilenceEnd(Object sender, _IPhoneToneDecoderEvents_OnSilenceEndEvent e)
 		{
-			if (AxPhoneToneDecoderEvent_OnSilenceEndEvent != null)
+			if (OnSilenceEnd != null)
 			{
-				AxPhoneToneDecoderEvent_OnSilenceEndEvent(sender, e);
+				OnSilenceEnd(sender, e);
 			}
 		}
 
 		internal void RaiseOnOnFrequencyDetected(Object sender, _IPhoneToneDecoderEvents_OnFrequencyDetectedEvent e)
 		{
-			if (AxPhoneToneDecoderEvent_OnFrequencyDetectedEvent != null)
+			if (OnFrequencyDetected != null)
 			{
-				AxPhoneToneDecoderEvent_OnFrequencyDetectedEvent(sender, e);
+				OnFrequencyDetected(sender, e);
 			}
 		}
 
 		internal void RaiseOnOnSpectrumData(Object sender, EventArgs e)
 		{
-			if (AxPhoneToneDecoderEvent_OnSpectrumDataEvent != null)
+			if (OnSpectrumData != null)
 			{
-				AxPhoneToneDecoderEvent_OnSpectrumDataEvent(sender, e);
+				OnSpectrumData(sender, e);
 			}
 		}
 
 		internal void RaiseOnOnTTY(Object sender, _IPhoneToneDecoderEvents_OnTTYEvent e)
 		{
-			if (AxPhoneToneDecoderEvent_OnTTYEvent != null)
+			if (OnTTY != null)
 			{
-				AxPhoneToneDecoderEvent_OnTTYEvent(sender, e);
+				OnTTY(sender, e);
 			}
 		}
 
 		internal void RaiseOnOnCallerID(Object sender, _IPhoneToneDecoderEvents_OnCallerIDEvent e)
 		{
-			if (AxPhoneToneDecoderEvent_OnCallerIDEvent != null)
+			if (OnCallerID != null)
 			{
-				AxPhoneToneDecoderEvent_OnCallerIDEvent(sender, e);
+				OnCallerID(sender, e);
 			}
 		}
 
 		internal void RaiseOnOnDebug(Object sender, _IPhoneToneDecoderEvents_OnDebugEvent e)
 		{
-			if (AxPhoneToneDecoderEvent_OnDebugEvent != null)
+			if (OnDebug != null)
 			{
-				AxPhoneToneDecoderEvent_OnDebugEvent(sender, e);
+				OnDebug(sender, e);
 			}
 		}
 
 		internal void RaiseOnOnToneDetected(Object sender, _IPhoneToneDecoderEvents_OnToneDetectedEvent e)
 		{
-			if (AxPhoneToneDecoderEvent_OnToneDetectedEvent != null)
+			if (OnToneDetected != null)
 			{
-				AxPhoneToneDecoderEvent_OnToneDetectedEvent(sender, e);
+				OnToneDetected(sender, e);
 			}
 		}
 
 		internal void RaiseOnOnMF(Object sender, _IPhoneToneDecoderEvents_OnMFEvent e)
 		{
-			if (AxPhoneToneDecoderEvent_OnMFEvent != null)
+			if (OnMF != null)
 			{
-				AxPhoneToneDecoderEvent_OnMFEvent(sender, e);
+				OnMF(sender, e);
 			}
 		}
 
 		internal void RaiseOnOnPaging(Object sender, _IPhoneToneDecoderEvents_OnPagingEvent e)
 		{
-			if (AxPhoneToneDecoderEvent_OnPagingEvent != null)
+			if (OnPaging != null)
 			{
-				AxPhoneToneDecoderEvent_OnPagingEvent(sender, e);
+				OnPaging(sender, e);
 			}
 		}
 
 		internal void RaiseOnOnSAME(Object sender, _IPhoneToneDecoderEvents_OnSAMEEvent e)
 		{
-			if (AxPhoneToneDecoderEvent_OnSAMEEvent != null)
+			if (OnSAME != null)
 			{
-				AxPhoneToneDecoderEvent_OnSAMEEvent(sender, e);
+				OnSAME(sender, e);
 			}
 		}
 
 		internal void RaiseOnOnVMWI(Object sender, _IPhoneToneDecoderEvents_OnVMWIEvent e)
 		{
-			if (AxPhoneToneDecoderEvent_OnVMWIEvent != null)
+			if (OnVMWI != null)
 			{
-				AxPhoneToneDecoderEvent_OnVMWIEvent(sender, e);
+				OnVMWI(sender, e);
 			}
 		}
 
