@@ -1,7 +1,6 @@
 using Microsoft.Win32;
 using System;
 using System.ComponentModel;
-using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 using System.Windows.Forms;
 
@@ -29,15 +28,6 @@ namespace AxWAVEEXCONTROLLib
 		/// The connection point subscription opened in CreateSink and closed in DetachSink.
 		/// </summary>
 		private ConnectionPointCookie cookie = null;
-		private EventHandler AxWaveExCtrlEvent_OnPlayDoneEvent;
-		private EventHandler AxWaveExCtrlEvent_OnRecordDoneEvent;
-		private EventHandler AxWaveExCtrlEvent_OnWaveInDataReadyEvent;
-		private EventHandler AxWaveExCtrlEvent_OnWaveOutRequestDataEvent;
-		private _IWaveExCtrlEvents_OnDebugEventHandler AxWaveExCtrlEvent_OnDebugEvent;
-		private EventHandler AxWaveExCtrlEvent_OnRecordTimeOutEvent;
-		private _IWaveExCtrlEvents_OnConvertProgressEventHandler AxWaveExCtrlEvent_OnConvertProgressEvent;
-		private _IWaveExCtrlEvents_OnPositionChangeEventHandler AxWaveExCtrlEvent_OnPositionChangeEvent;
-		private _IWaveExCtrlEvents_OnConvertStreamEventHandler AxWaveExCtrlEvent_OnConvertStreamEvent;
 		/// <summary>
 		/// AxHost creates the ActiveX control from this class id. The control itself only exists
 		/// after the handle is created, not when this constructor returns.
@@ -688,133 +678,15 @@ namespace AxWAVEEXCONTROLLib
 			}
 		}
 
-		public event EventHandler OnPlayDone
-		{
-			// Synchronized locks on the instance, so adding and removing handlers from several
-			// threads cannot lose a subscription, but the Raise methods read the field without
-			// that lock.
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxWaveExCtrlEvent_OnPlayDoneEvent = (EventHandler) Delegate.Combine(AxWaveExCtrlEvent_OnPlayDoneEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxWaveExCtrlEvent_OnPlayDoneEvent = (EventHandler) Delegate.Remove(AxWaveExCtrlEvent_OnPlayDoneEvent, value);
-			}
-		}
-
-		public event EventHandler OnRecordDone
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxWaveExCtrlEvent_OnRecordDoneEvent = (EventHandler) Delegate.Combine(AxWaveExCtrlEvent_OnRecordDoneEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxWaveExCtrlEvent_OnRecordDoneEvent = (EventHandler) Delegate.Remove(AxWaveExCtrlEvent_OnRecordDoneEvent, value);
-			}
-		}
-
-		public event EventHandler OnWaveInDataReady
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxWaveExCtrlEvent_OnWaveInDataReadyEvent = (EventHandler) Delegate.Combine(AxWaveExCtrlEvent_OnWaveInDataReadyEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxWaveExCtrlEvent_OnWaveInDataReadyEvent = (EventHandler) Delegate.Remove(AxWaveExCtrlEvent_OnWaveInDataReadyEvent, value);
-			}
-		}
-		public event EventHandler OnWaveOutRequestData
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxWaveExCtrlEvent_OnWaveOutRequestDataEvent = (EventHandler) Delegate.Combine(AxWaveExCtrlEvent_OnWaveOutRequestDataEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxWaveExCtrlEvent_OnWaveOutRequestDataEvent = (EventHandler) Delegate.Remove(AxWaveExCtrlEvent_OnWaveOutRequestDataEvent, value);
-			}
-		}
-
-		public event _IWaveExCtrlEvents_OnDebugEventHandler OnDebug
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxWaveExCtrlEvent_OnDebugEvent = (_IWaveExCtrlEvents_OnDebugEventHandler) Delegate.Combine(AxWaveExCtrlEvent_OnDebugEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxWaveExCtrlEvent_OnDebugEvent = (_IWaveExCtrlEvents_OnDebugEventHandler) Delegate.Remove(AxWaveExCtrlEvent_OnDebugEvent, value);
-			}
-		}
-
-		public event EventHandler OnRecordTimeOut
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxWaveExCtrlEvent_OnRecordTimeOutEvent = (EventHandler) Delegate.Combine(AxWaveExCtrlEvent_OnRecordTimeOutEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxWaveExCtrlEvent_OnRecordTimeOutEvent = (EventHandler) Delegate.Remove(AxWaveExCtrlEvent_OnRecordTimeOutEvent, value);
-			}
-		}
-
-		public event _IWaveExCtrlEvents_OnConvertProgressEventHandler OnConvertProgress
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxWaveExCtrlEvent_OnConvertProgressEvent = (_IWaveExCtrlEvents_OnConvertProgressEventHandler) Delegate.Combine(AxWaveExCtrlEvent_OnConvertProgressEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxWaveExCtrlEvent_OnConvertProgressEvent = (_IWaveExCtrlEvents_OnConvertProgressEventHandler) Delegate.Remove(AxWaveExCtrlEvent_OnConvertProgressEvent, value);
-			}
-		}
-
-		public event _IWaveExCtrlEvents_OnPositionChangeEventHandler OnPositionChange
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxWaveExCtrlEvent_OnPositionChangeEvent = (_IWaveExCtrlEvents_OnPositionChangeEventHandler) Delegate.Combine(AxWaveExCtrlEvent_OnPositionChangeEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxWaveExCtrlEvent_OnPositionChangeEvent = (_IWaveExCtrlEvents_OnPositionChangeEventHandler) Delegate.Remove(AxWaveExCtrlEvent_OnPositionChangeEvent, value);
-			}
-		}
-
-		public event _IWaveExCtrlEvents_OnConvertStreamEventHandler OnConvertStream
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			add
-			{
-				AxWaveExCtrlEvent_OnConvertStreamEvent = (_IWaveExCtrlEvents_OnConvertStreamEventHandler) Delegate.Combine(AxWaveExCtrlEvent_OnConvertStreamEvent, value);
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			remove
-			{
-				AxWaveExCtrlEvent_OnConvertStreamEvent = (_IWaveExCtrlEvents_OnConvertStreamEventHandler) Delegate.Remove(AxWaveExCtrlEvent_OnConvertStreamEvent, value);
-			}
-		}
+		public event EventHandler OnPlayDone;
+		public event EventHandler OnRecordDone;
+		public event EventHandler OnWaveInDataReady;
+		public event EventHandler OnWaveOutRequestData;
+		public event _IWaveExCtrlEvents_OnDebugEventHandler OnDebug;
+		public event EventHandler OnRecordTimeOut;
+		public event _IWaveExCtrlEvents_OnConvertProgressEventHandler OnConvertProgress;
+		public event _IWaveExCtrlEvents_OnPositionChangeEventHandler OnPositionChange;
+		public event _IWaveExCtrlEvents_OnConvertStreamEventHandler OnConvertStream;
     
 		/// <summary>
 		/// Every stream conversion call goes straight to the control, and nothing here enforces
@@ -848,8 +720,7 @@ namespace AxWAVEEXCONTROLLib
 			{
 				throw new InvalidActiveXStateException("ConvertStreamWrite", ActiveXInvokeKind.MethodInvoke);
 			}
-			System.Int32 _retVal = ocx.ConvertStreamWrite(rawData, offset, count);
-			return _retVal;
+			return ocx.ConvertStreamWrite(rawData, offset, count);
 		}
 
 		/// <summary>
@@ -863,8 +734,7 @@ namespace AxWAVEEXCONTROLLib
 			{
 				throw new InvalidActiveXStateException("ConvertStreamRead", ActiveXInvokeKind.MethodInvoke);
 			}
-			System.Int32 _retVal = ocx.ConvertStreamRead(ref rawData, offset, ref count);
-			return _retVal;
+			return ocx.ConvertStreamRead(ref rawData, offset, ref count);
 		}
 
 		/// <summary>
@@ -903,8 +773,7 @@ namespace AxWAVEEXCONTROLLib
 			{
 				throw new InvalidActiveXStateException("WaveInGetDeviceName", ActiveXInvokeKind.MethodInvoke);
 			}
-			System.String _retVal = ocx.WaveInGetDeviceName(deviceID);
-			return _retVal;
+			return ocx.WaveInGetDeviceName(deviceID);
 		}
     
 		/// <summary>
@@ -917,8 +786,7 @@ namespace AxWAVEEXCONTROLLib
 			{
 				throw new InvalidActiveXStateException("WaveOutGetDeviceName", ActiveXInvokeKind.MethodInvoke);
 			}
-			System.String _retVal = ocx.WaveOutGetDeviceName(deviceID);
-			return _retVal;
+			return ocx.WaveOutGetDeviceName(deviceID);
 		}
 
 		public virtual bool Record()
@@ -930,17 +798,10 @@ namespace AxWAVEEXCONTROLLib
 			// The parameterless overload calls the control's Record method through reflection on
 			// the interface type, with a one-element argument array, rather than through the typed
 			// call in the overload below.
-			object [] _args;
-			Type _type;
-			System.Reflection.MethodInfo _meth;
-			bool retVal;
-			_args = new object [1] {System.Reflection.Missing.Value};
-			_type = typeof(WAVEEXCONTROLLib.IWaveExCtrl);
-			_meth = _type.GetMethod("Record");
+			System.Reflection.MethodInfo method = typeof(WAVEEXCONTROLLib.IWaveExCtrl).GetMethod("Record");
 			// Exceptions from the control come back wrapped in TargetInvocationException here,
 			// unlike the typed overload, which lets them through directly.
-			retVal = (bool)_meth.Invoke(ocx, _args);
-			return retVal;
+			return (bool) method.Invoke(ocx, new object[] { System.Reflection.Missing.Value });
 		}
 
 		public virtual bool Record(System.String saveFileName)
@@ -949,8 +810,7 @@ namespace AxWAVEEXCONTROLLib
 			{
 				throw new InvalidActiveXStateException("Record", ActiveXInvokeKind.MethodInvoke);
 			}
-			bool _retVal = ocx.Record(saveFileName);
-			return _retVal;
+			return ocx.Record(saveFileName);
 		}
 
 		public virtual bool Play()
@@ -961,17 +821,10 @@ namespace AxWAVEEXCONTROLLib
 			}
 			// As with Record(), the parameterless overload calls the control's Play method through
 			// reflection with a one-element argument array.
-			object [] _args;
-			Type _type;
-			System.Reflection.MethodInfo _meth;
-			bool retVal;
-			_args = new object [1] {System.Reflection.Missing.Value};
-			_type = typeof(WAVEEXCONTROLLib.IWaveExCtrl);
-			_meth = _type.GetMethod("Play");
+			System.Reflection.MethodInfo method = typeof(WAVEEXCONTROLLib.IWaveExCtrl).GetMethod("Play");
 			// Exceptions from the control arrive wrapped in TargetInvocationException, unlike the
 			// typed Play overload.
-			retVal = (bool)_meth.Invoke(ocx, _args);
-			return retVal;
+			return (bool) method.Invoke(ocx, new object[] { System.Reflection.Missing.Value });
 		}
 
 		public virtual bool Play(System.String openFileName)
@@ -980,8 +833,7 @@ namespace AxWAVEEXCONTROLLib
 			{
 				throw new InvalidActiveXStateException("Play", ActiveXInvokeKind.MethodInvoke);
 			}
-			bool _retVal = ocx.Play(openFileName);
-			return _retVal;
+			return ocx.Play(openFileName);
 		}
 
 		public virtual void PlayStop()
@@ -1012,8 +864,7 @@ namespace AxWAVEEXCONTROLLib
 			{
 				throw new InvalidActiveXStateException("SetWaveOutBuffer", ActiveXInvokeKind.MethodInvoke);
 			}
-			System.Int32 _retVal = ocx.SetWaveOutBuffer(bufferData, bufferSize);
-			return _retVal;
+			return ocx.SetWaveOutBuffer(bufferData, bufferSize);
 		}
     
 		public virtual bool ConvertFile(System.String inputFileName, System.String outputFileName)
@@ -1022,8 +873,7 @@ namespace AxWAVEEXCONTROLLib
 			{
 				throw new InvalidActiveXStateException("ConvertFile", ActiveXInvokeKind.MethodInvoke);
 			}
-			bool _retVal = ocx.ConvertFile(inputFileName, outputFileName);
-			return _retVal;
+			return ocx.ConvertFile(inputFileName, outputFileName);
 		}
 
 		/// <summary>
@@ -1068,7 +918,7 @@ namespace AxWAVEEXCONTROLLib
                 cookie = new ConnectionPointCookie(ocx, eventMulticaster, typeof(WAVEEXCONTROLLib._IWaveExCtrlEvents));
 
 			}
-			catch (Exception exception1)
+			catch (Exception)
 			{
 				// do nothing.
 			}
@@ -1084,7 +934,7 @@ namespace AxWAVEEXCONTROLLib
 			{
 				cookie.Disconnect();
 			}
-			catch (Exception exception1)
+			catch (Exception)
 			{
 				// do nothing.
 			}
@@ -1099,47 +949,46 @@ namespace AxWAVEEXCONTROLLib
 				// InvalidActiveXStateException instead of calling into the control.
 				ocx = (WAVEEXCONTROLLib.IWaveExCtrl) GetOcx();
 			}
-			catch (Exception exception1)
+			catch (Exception)
 			{
 				// do nothing.
 			}
 		}
     
 		/// <summary>
-		/// Called by the event multicaster when the control fires its event. The handler list is
-		/// read without the add and remove lock.
+		/// Called by the event multicaster when the control fires its event.
 		/// </summary>
 		internal void RaiseOnOnPlayDone(Object sender, EventArgs e)
 		{
-			if (AxWaveExCtrlEvent_OnPlayDoneEvent != null)
+			if (OnPlayDone != null)
 			{
 				// Handlers run on the thread the control uses to fire the event, and any exception
 				// a handler throws goes back to that caller.
-				AxWaveExCtrlEvent_OnPlayDoneEvent(sender, e);
+				OnPlayDone(sender, e);
 			}
 		}
 
 		internal void RaiseOnOnRecordDone(Object sender, EventArgs e)
 		{
-			if (AxWaveExCtrlEvent_OnRecordDoneEvent != null)
+			if (OnRecordDone != null)
 			{
-				AxWaveExCtrlEvent_OnRecordDoneEvent(sender, e);
+				OnRecordDone(sender, e);
 			}
 		}
 
 		internal void RaiseOnOnWaveInDataReady(Object sender, EventArgs e)
 		{
-			if (AxWaveExCtrlEvent_OnWaveInDataReadyEvent != null)
+			if (OnWaveInDataReady != null)
 			{
-				AxWaveExCtrlEvent_OnWaveInDataReadyEvent(sender, e);
+				OnWaveInDataReady(sender, e);
 			}
 		}
 
 		internal void RaiseOnOnWaveOutRequestData(Object sender, EventArgs e)
 		{
-			if (AxWaveExCtrlEvent_OnWaveOutRequestDataEvent != null)
+			if (OnWaveOutRequestData != null)
 			{
-				AxWaveExCtrlEvent_OnWaveOutRequestDataEvent(sender, e);
+				OnWaveOutRequestData(sender, e);
 			}
 		}
 
@@ -1149,41 +998,41 @@ namespace AxWAVEEXCONTROLLib
 		/// </summary>
 		internal void RaiseOnOnDebug(Object sender, _IWaveExCtrlEvents_OnDebugEvent e)
 		{
-			if (AxWaveExCtrlEvent_OnDebugEvent != null)
+			if (OnDebug != null)
 			{
-				AxWaveExCtrlEvent_OnDebugEvent(sender, e);
+				OnDebug(sender, e);
 			}
 		}
 
 		internal void RaiseOnOnRecordTimeOut(Object sender, EventArgs e)
 		{
-			if (AxWaveExCtrlEvent_OnRecordTimeOutEvent != null)
+			if (OnRecordTimeOut != null)
 			{
-				AxWaveExCtrlEvent_OnRecordTimeOutEvent(sender, e);
+				OnRecordTimeOut(sender, e);
 			}
 		}
 
 		internal void RaiseOnOnConvertProgress(Object sender, _IWaveExCtrlEvents_OnConvertProgressEvent e)
 		{
-			if (AxWaveExCtrlEvent_OnConvertProgressEvent != null)
+			if (OnConvertProgress != null)
 			{
-				AxWaveExCtrlEvent_OnConvertProgressEvent(sender, e);
+				OnConvertProgress(sender, e);
 			}
 		}
 
 		internal void RaiseOnOnPositionChange(Object sender, _IWaveExCtrlEvents_OnPositionChangeEvent e)
 		{
-			if (AxWaveExCtrlEvent_OnPositionChangeEvent != null)
+			if (OnPositionChange != null)
 			{
-				AxWaveExCtrlEvent_OnPositionChangeEvent(sender, e);
+				OnPositionChange(sender, e);
 			}
 		}
 
 		internal void RaiseOnOnConvertStream(Object sender, _IWaveExCtrlEvents_OnConvertStreamEvent e)
 		{
-			if (AxWaveExCtrlEvent_OnConvertStreamEvent != null)
+			if (OnConvertStream != null)
 			{
-				AxWaveExCtrlEvent_OnConvertStreamEvent(sender, e);
+				OnConvertStream(sender, e);
 			}
 		}
 
