@@ -45,7 +45,7 @@ namespace TONEDECODERLib
             // If the container has no connection point for this GUID, the call fails and neither
             // field is set. The next add then retries Init.
             m_ConnectionPointContainer.FindConnectionPoint(ref guid, out pCP);
-            m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)pCP;
+            m_ConnectionPoint = pCP;
             // The list is created only after the lookup succeeds, so a failed lookup leaves both
             // fields null together.
             m_aEventSinkHelpers = new System.Collections.ArrayList();

@@ -46,35 +46,35 @@ namespace TONEDECODERLib
         /// Signatures must match the event interface exactly, since the component calls these
         /// members through it. Arguments are forwarded unchanged and in the same order.
         /// </summary>
-        public void OnDTMF(int a, int b)
+        public void OnDTMF(int Key, int Position)
         {
             if (m_OnDTMFDelegate != null)
             {
-                m_OnDTMFDelegate(a, b);
+                m_OnDTMFDelegate(Key, Position);
             }
         }
 
-        public void OnSilenceStart(int a)
+        public void OnSilenceStart(int StartPos)
         {
             if (m_OnSilenceStartDelegate != null)
             {
-                m_OnSilenceStartDelegate(a);
+                m_OnSilenceStartDelegate(StartPos);
             }
         }
 
-        public void OnSilenceEnd(int a, int b)
+        public void OnSilenceEnd(int EndPos, int duration)
         {
             if (m_OnSilenceEndDelegate != null)
             {
-                m_OnSilenceEndDelegate(a, b);
+                m_OnSilenceEndDelegate(EndPos, duration);
             }
         }
 
-        public void OnFrequencyDetected([In] double a, [In] double b, int c, int d)
+        public void OnFrequencyDetected([In] double Frequency, [In] double secondFreq, int duration, int StartPos)
         {
             if (m_OnFrequencyDetectedDelegate != null)
             {
-                m_OnFrequencyDetectedDelegate(a, b, c, d);
+                m_OnFrequencyDetectedDelegate(Frequency, secondFreq, duration, StartPos);
             }
         }
 
@@ -86,67 +86,67 @@ namespace TONEDECODERLib
             }
         }
 
-        public void OnTTY(int a, int b)
+        public void OnTTY(int RecvChar, int Position)
         {
             if (m_OnTTYDelegate != null)
             {
-                m_OnTTYDelegate(a, b);
+                m_OnTTYDelegate(RecvChar, Position);
             }
         }
 
-        public void OnCallerID(string a, string b, string c, string d, int e)
+        public void OnCallerID(string Name, string CallerNumber, string CalledNumber, string DateTime, int Position)
         {
             if (m_OnCallerIDDelegate != null)
             {
-                m_OnCallerIDDelegate(a, b, c, d, e);
+                m_OnCallerIDDelegate(Name, CallerNumber, CalledNumber, DateTime, Position);
             }
         }
 
-        public void OnDebug(string a, int b)
+        public void OnDebug(string sMsg, int RefCode)
         {
             if (m_OnDebugDelegate != null)
             {
-                m_OnDebugDelegate(a, b);
+                m_OnDebugDelegate(sMsg, RefCode);
             }
         }
 
-        public void OnToneDetected(int a, int b)
+        public void OnToneDetected(int AppSpecific, int Position)
         {
             if (m_OnToneDetectedDelegate != null)
             {
-                m_OnToneDetectedDelegate(a, b);
+                m_OnToneDetectedDelegate(AppSpecific, Position);
             }
         }
 
-        public void OnMF(int a, int b)
+        public void OnMF(int Key, int Position)
         {
             if (m_OnMFDelegate != null)
             {
-                m_OnMFDelegate(a, b);
+                m_OnMFDelegate(Key, Position);
             }
         }
 
-        public void OnPaging(int a, int b)
+        public void OnPaging(int Key, int Position)
         {
             if (m_OnPagingDelegate != null)
             {
-                m_OnPagingDelegate(a, b);
+                m_OnPagingDelegate(Key, Position);
             }
         }
 
-        public void OnSAME(string a, int b)
+        public void OnSAME(string RecvData, int Position)
         {
             if (m_OnSAMEDelegate != null)
             {
-                m_OnSAMEDelegate(a, b);
+                m_OnSAMEDelegate(RecvData, Position);
             }
         }
 
-        public void OnVMWI(VMWI_STATUS a, int b, int c)
+        public void OnVMWI(VMWI_STATUS Status, int ParamsData, int Position)
         {
             if (m_OnVMWIDelegate != null)
             {
-                m_OnVMWIDelegate(a, b, c);
+                m_OnVMWIDelegate(Status, ParamsData, Position);
             }
         }
 
