@@ -50,43 +50,43 @@ namespace SPECTRUMVIEWLib
     }
 
     /// <summary>
-    ///    _ISpectrumViewEvents イベント インターフェイスの OnLButtonDown メソッドを提供するデリゲート。
+    ///    The delegate for the OnLButtonDown method of the _ISpectrumViewEvents event interface.
     /// </summary>
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ISpectrumViewEvents_OnLButtonDownEventHandler([System.Runtime.InteropServices.In()] int xPos, int yPos, int wParam);
 
     /// <summary>
-    ///    _ISpectrumViewEvents イベント インターフェイスの OnLButtonUp メソッドを提供するデリゲート。
+    ///    The delegate for the OnLButtonUp method of the _ISpectrumViewEvents event interface.
     /// </summary>
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ISpectrumViewEvents_OnLButtonUpEventHandler([System.Runtime.InteropServices.In()] int xPos, int yPos, int wParam);
 
     /// <summary>
-    ///    _ISpectrumViewEvents イベント インターフェイスの OnMouseMove メソッドを提供するデリゲート。
+    ///    The delegate for the OnMouseMove method of the _ISpectrumViewEvents event interface.
     /// </summary>
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ISpectrumViewEvents_OnMouseMoveEventHandler([System.Runtime.InteropServices.In()] int xPos, int yPos, int wParam);
 
     /// <summary>
-    ///    _ISpectrumViewEvents イベント インターフェイスの OnRButtonDown メソッドを提供するデリゲート。
+    ///    The delegate for the OnRButtonDown method of the _ISpectrumViewEvents event interface.
     /// </summary>
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ISpectrumViewEvents_OnRButtonDownEventHandler([System.Runtime.InteropServices.In()] int xPos, int yPos, int wParam);
 
     /// <summary>
-    ///    _ISpectrumViewEvents イベント インターフェイスの OnRButtonUp メソッドを提供するデリゲート。
+    ///    The delegate for the OnRButtonUp method of the _ISpectrumViewEvents event interface.
     /// </summary>
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ISpectrumViewEvents_OnRButtonUpEventHandler([System.Runtime.InteropServices.In()] int xPos, int yPos, int wParam);
 
     /// <summary>
-    ///    _ISpectrumViewEvents イベント インターフェイスの OnPeak メソッドを提供するデリゲート。
+    ///    The delegate for the OnPeak method of the _ISpectrumViewEvents event interface.
     /// </summary>
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _ISpectrumViewEvents_OnPeakEventHandler(float Value);
 
     /// <summary>
-    ///    SpectrumView のイベント インターフェイス。
+    ///    The event interface of SpectrumView.
     /// </summary>
     [System.Runtime.InteropServices.Guid("315644E5-029B-4EBD-B52F-2D4F457573B0")]
     [System.Runtime.InteropServices.InterfaceType(System.Runtime.InteropServices.ComInterfaceType.InterfaceIsIDispatch)]
@@ -129,96 +129,96 @@ namespace SPECTRUMVIEWLib
     }
 
     /// <summary>
-    ///    _ISpectrumViewEvents イベント インターフェイスを実装し、このインターフェイスを実装しているオブジェクトの
-    ///    _ISpectrumViewEvents イベントを発生させるオブジェクト。
+    ///    Implements the _ISpectrumViewEvents event interface and raises the _ISpectrumViewEvents
+    ///    events of the object that implements that interface.
     /// </summary>
     [System.Runtime.InteropServices.TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FHidden)]
     [System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)]
     public sealed class _ISpectrumViewEvents_SinkHelper : _ISpectrumViewEvents {
 
         /// <summary>
-        /// Called by the control on a left button press. Arguments a, b and c arrive in the order
+        /// Called by the control on a left button press. The arguments arrive in the order
         /// xPos, yPos, wParam and are passed on unchanged. With no delegate assigned, the event is
         /// dropped.
         /// </summary>
-        public void OnLButtonDown(int a, int b, int c) {
-            if ((this.m_OnLButtonDownDelegate != null)) {
-                this.m_OnLButtonDownDelegate(a, b, c);
+        public void OnLButtonDown(int xPos, int yPos, int wParam) {
+            if (this.m_OnLButtonDownDelegate != null) {
+                this.m_OnLButtonDownDelegate(xPos, yPos, wParam);
             }
         }
 
         /// <summary>
         /// Same forwarding as OnLButtonDown, for the left button release.
         /// </summary>
-        public void OnLButtonUp(int a, int b, int c) {
-            if ((this.m_OnLButtonUpDelegate != null)) {
-                this.m_OnLButtonUpDelegate(a, b, c);
+        public void OnLButtonUp(int xPos, int yPos, int wParam) {
+            if (this.m_OnLButtonUpDelegate != null) {
+                this.m_OnLButtonUpDelegate(xPos, yPos, wParam);
             }
         }
 
         /// <summary>
         /// Same forwarding as OnLButtonDown, for pointer movement.
         /// </summary>
-        public void OnMouseMove(int a, int b, int c) {
-            if ((this.m_OnMouseMoveDelegate != null)) {
-                this.m_OnMouseMoveDelegate(a, b, c);
+        public void OnMouseMove(int xPos, int yPos, int wParam) {
+            if (this.m_OnMouseMoveDelegate != null) {
+                this.m_OnMouseMoveDelegate(xPos, yPos, wParam);
             }
         }
 
         /// <summary>
         /// Same forwarding as OnLButtonDown, for a right button press.
         /// </summary>
-        public void OnRButtonDown(int a, int b, int c) {
-            if ((this.m_OnRButtonDownDelegate != null)) {
-                this.m_OnRButtonDownDelegate(a, b, c);
+        public void OnRButtonDown(int xPos, int yPos, int wParam) {
+            if (this.m_OnRButtonDownDelegate != null) {
+                this.m_OnRButtonDownDelegate(xPos, yPos, wParam);
             }
         }
 
         /// <summary>
         /// Same forwarding as OnLButtonDown, for the right button release.
         /// </summary>
-        public void OnRButtonUp(int a, int b, int c) {
-            if ((this.m_OnRButtonUpDelegate != null)) {
-                this.m_OnRButtonUpDelegate(a, b, c);
+        public void OnRButtonUp(int xPos, int yPos, int wParam) {
+            if (this.m_OnRButtonUpDelegate != null) {
+                this.m_OnRButtonUpDelegate(xPos, yPos, wParam);
             }
         }
 
         /// <summary>
         /// Forwards the control's peak value unchanged, and drops it when no handler is assigned.
         /// </summary>
-        public void OnPeak(float a) {
-            if ((this.m_OnPeakDelegate != null)) {
-                this.m_OnPeakDelegate(a);
+        public void OnPeak(float Value) {
+            if (this.m_OnPeakDelegate != null) {
+                this.m_OnPeakDelegate(Value);
             }
         }
 
         /// <summary>
-        ///    .NET クライアント アプリケーションが指定されたデリゲートをイベントに結合できるようにするための <see cref="_ISpectrumViewEvents_OnLButtonDownEventHandler" /> デリゲート。
+        ///    The <see cref="_ISpectrumViewEvents_OnLButtonDownEventHandler" /> delegate, which lets a .NET client bind the given delegate to the event.
         /// </summary>
         public _ISpectrumViewEvents_OnLButtonDownEventHandler m_OnLButtonDownDelegate;
 
         /// <summary>
-        ///    .NET クライアント アプリケーションが指定されたデリゲートをイベントに結合できるようにするための <see cref="_ISpectrumViewEvents_OnLButtonUpEventHandler" /> デリゲート。
+        ///    The <see cref="_ISpectrumViewEvents_OnLButtonUpEventHandler" /> delegate, which lets a .NET client bind the given delegate to the event.
         /// </summary>
         public _ISpectrumViewEvents_OnLButtonUpEventHandler m_OnLButtonUpDelegate;
 
         /// <summary>
-        ///    .NET クライアント アプリケーションが指定されたデリゲートをイベントに結合できるようにするための <see cref="_ISpectrumViewEvents_OnMouseMoveEventHandler" /> デリゲート。
+        ///    The <see cref="_ISpectrumViewEvents_OnMouseMoveEventHandler" /> delegate, which lets a .NET client bind the given delegate to the event.
         /// </summary>
         public _ISpectrumViewEvents_OnMouseMoveEventHandler m_OnMouseMoveDelegate;
 
         /// <summary>
-        ///    .NET クライアント アプリケーションが指定されたデリゲートをイベントに結合できるようにするための <see cref="_ISpectrumViewEvents_OnRButtonDownEventHandler" /> デリゲート。
+        ///    The <see cref="_ISpectrumViewEvents_OnRButtonDownEventHandler" /> delegate, which lets a .NET client bind the given delegate to the event.
         /// </summary>
         public _ISpectrumViewEvents_OnRButtonDownEventHandler m_OnRButtonDownDelegate;
 
         /// <summary>
-        ///    .NET クライアント アプリケーションが指定されたデリゲートをイベントに結合できるようにするための <see cref="_ISpectrumViewEvents_OnRButtonUpEventHandler" /> デリゲート。
+        ///    The <see cref="_ISpectrumViewEvents_OnRButtonUpEventHandler" /> delegate, which lets a .NET client bind the given delegate to the event.
         /// </summary>
         public _ISpectrumViewEvents_OnRButtonUpEventHandler m_OnRButtonUpDelegate;
 
         /// <summary>
-        ///    .NET クライアント アプリケーションが指定されたデリゲートをイベントに結合できるようにするための <see cref="_ISpectrumViewEvents_OnPeakEventHandler" /> デリゲート。
+        ///    The <see cref="_ISpectrumViewEvents_OnPeakEventHandler" /> delegate, which lets a .NET client bind the given delegate to the event.
         /// </summary>
         public _ISpectrumViewEvents_OnPeakEventHandler m_OnPeakDelegate;
 
@@ -250,12 +250,12 @@ namespace SPECTRUMVIEWLib
     public enum CHANNEL_OPT {
 
         /// <summary>
-        ///    列挙値 LEFT_CHANNEL は整数値 0 を表します。
+        ///    The enumeration value LEFT_CHANNEL stands for the integer 0.
         /// </summary>
         LEFT_CHANNEL = 0,
 
         /// <summary>
-        ///    列挙値 RIGHT_CHANNEL は整数値 1 を表します。
+        ///    The enumeration value RIGHT_CHANNEL stands for the integer 1.
         /// </summary>
         RIGHT_CHANNEL = 1,
     }
@@ -266,22 +266,22 @@ namespace SPECTRUMVIEWLib
     public enum GRAPY_DISPLAY {
 
         /// <summary>
-        ///    列挙値 Spectrum_Lines は整数値 0 を表します。
+        ///    The enumeration value Spectrum_Lines stands for the integer 0.
         /// </summary>
         Spectrum_Lines = 0,
 
         /// <summary>
-        ///    列挙値 Spectrum_Area は整数値 1 を表します。
+        ///    The enumeration value Spectrum_Area stands for the integer 1.
         /// </summary>
         Spectrum_Area = 1,
 
         /// <summary>
-        ///    列挙値 WAVE_Lines は整数値 2 を表します。
+        ///    The enumeration value WAVE_Lines stands for the integer 2.
         /// </summary>
         WAVE_Lines = 2,
 
         /// <summary>
-        ///    列挙値 Volume_Indicator は整数値 3 を表します。
+        ///    The enumeration value Volume_Indicator stands for the integer 3.
         /// </summary>
         Volume_Indicator = 3,
     }
@@ -293,32 +293,32 @@ namespace SPECTRUMVIEWLib
     public enum INDICATOR_RANGE {
 
         /// <summary>
-        ///    列挙値 RANGE_24 は整数値 0 を表します。
+        ///    The enumeration value RANGE_24 stands for the integer 0.
         /// </summary>
         RANGE_24 = 0,
 
         /// <summary>
-        ///    列挙値 RANGE_48 は整数値 1 を表します。
+        ///    The enumeration value RANGE_48 stands for the integer 1.
         /// </summary>
         RANGE_48 = 1,
 
         /// <summary>
-        ///    列挙値 RANGE_60 は整数値 2 を表します。
+        ///    The enumeration value RANGE_60 stands for the integer 2.
         /// </summary>
         RANGE_60 = 2,
 
         /// <summary>
-        ///    列挙値 RANGE_72 は整数値 3 を表します。
+        ///    The enumeration value RANGE_72 stands for the integer 3.
         /// </summary>
         RANGE_72 = 3,
 
         /// <summary>
-        ///    列挙値 RANGE_96 は整数値 4 を表します。
+        ///    The enumeration value RANGE_96 stands for the integer 4.
         /// </summary>
         RANGE_96 = 4,
 
         /// <summary>
-        ///    列挙値 RANGE_120 は整数値 5 を表します。
+        ///    The enumeration value RANGE_120 stands for the integer 5.
         /// </summary>
         RANGE_120 = 5,
     }
@@ -332,22 +332,22 @@ namespace SPECTRUMVIEWLib
     public enum __MIDL___MIDL_itf_SpectrumView_0000_0001 {
 
         /// <summary>
-        ///    列挙値 Spectrum_Lines は整数値 0 を表します。
+        ///    The enumeration value Spectrum_Lines stands for the integer 0.
         /// </summary>
         Spectrum_Lines = 0,
 
         /// <summary>
-        ///    列挙値 Spectrum_Area は整数値 1 を表します。
+        ///    The enumeration value Spectrum_Area stands for the integer 1.
         /// </summary>
         Spectrum_Area = 1,
 
         /// <summary>
-        ///    列挙値 WAVE_Lines は整数値 2 を表します。
+        ///    The enumeration value WAVE_Lines stands for the integer 2.
         /// </summary>
         WAVE_Lines = 2,
 
         /// <summary>
-        ///    列挙値 Volume_Indicator は整数値 3 を表します。
+        ///    The enumeration value Volume_Indicator stands for the integer 3.
         /// </summary>
         Volume_Indicator = 3,
     }
@@ -361,32 +361,32 @@ namespace SPECTRUMVIEWLib
     public enum __MIDL___MIDL_itf_SpectrumView_0000_0002 {
 
         /// <summary>
-        ///    列挙値 RANGE_24 は整数値 0 を表します。
+        ///    The enumeration value RANGE_24 stands for the integer 0.
         /// </summary>
         RANGE_24 = 0,
 
         /// <summary>
-        ///    列挙値 RANGE_48 は整数値 1 を表します。
+        ///    The enumeration value RANGE_48 stands for the integer 1.
         /// </summary>
         RANGE_48 = 1,
 
         /// <summary>
-        ///    列挙値 RANGE_60 は整数値 2 を表します。
+        ///    The enumeration value RANGE_60 stands for the integer 2.
         /// </summary>
         RANGE_60 = 2,
 
         /// <summary>
-        ///    列挙値 RANGE_72 は整数値 3 を表します。
+        ///    The enumeration value RANGE_72 stands for the integer 3.
         /// </summary>
         RANGE_72 = 3,
 
         /// <summary>
-        ///    列挙値 RANGE_96 は整数値 4 を表します。
+        ///    The enumeration value RANGE_96 stands for the integer 4.
         /// </summary>
         RANGE_96 = 4,
 
         /// <summary>
-        ///    列挙値 RANGE_120 は整数値 5 を表します。
+        ///    The enumeration value RANGE_120 stands for the integer 5.
         /// </summary>
         RANGE_120 = 5,
     }
@@ -400,12 +400,12 @@ namespace SPECTRUMVIEWLib
     public enum __MIDL___MIDL_itf_SpectrumView_0000_0003 {
 
         /// <summary>
-        ///    列挙値 LEFT_CHANNEL は整数値 0 を表します。
+        ///    The enumeration value LEFT_CHANNEL stands for the integer 0.
         /// </summary>
         LEFT_CHANNEL = 0,
 
         /// <summary>
-        ///    列挙値 RIGHT_CHANNEL は整数値 1 を表します。
+        ///    The enumeration value RIGHT_CHANNEL stands for the integer 1.
         /// </summary>
         RIGHT_CHANNEL = 1,
     }

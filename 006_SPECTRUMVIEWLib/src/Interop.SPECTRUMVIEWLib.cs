@@ -4,7 +4,7 @@ namespace SPECTRUMVIEWLib
 {
 
     /// <summary>
-    ///    公開される COM コクラスの作成のサポート。
+    ///    Supports creating the exposed COM coclass.
     /// </summary>
     [System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)]
     [System.Runtime.InteropServices.ComSourceInterfaces(typeof(SPECTRUMVIEWLib._ISpectrumViewEvents))]

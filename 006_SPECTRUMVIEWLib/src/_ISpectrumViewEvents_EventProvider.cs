@@ -23,17 +23,17 @@ namespace SPECTRUMVIEWLib
         /// </summary>
         private void Init()
         {
-            System.Runtime.InteropServices.ComTypes.IConnectionPoint pCPLocal = null;
+            System.Runtime.InteropServices.ComTypes.IConnectionPoint connectionPoint = null;
             // The interface id of the event interface that FindConnectionPoint looks up.
             System.Guid g = new System.Guid(new byte[] {
-                    (byte)229, (byte)68, (byte)86, (byte)49, (byte)155, 
-                    (byte)2, (byte)189, (byte)78, (byte)181, (byte)47, 
-                    (byte)45, (byte)79, (byte)69, (byte)117, (byte)115, 
-                    (byte)176});
+                    229, 68, 86, 49, 155, 
+                    2, 189, 78, 181, 47, 
+                    45, 79, 69, 117, 115, 
+                    176});
             // If the component has no connection point for this id, the call throws and the fields
             // are left as they were.
-            m_ConnectionPointContainer.FindConnectionPoint(ref g, out pCPLocal);
-            m_ConnectionPoint = pCPLocal;
+            m_ConnectionPointContainer.FindConnectionPoint(ref g, out connectionPoint);
+            m_ConnectionPoint = connectionPoint;
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         
@@ -41,7 +41,7 @@ namespace SPECTRUMVIEWLib
         /// Each added handler gets its own sink helper and its own Advise call, so the component
         /// holds one connection per handler, not one per event kind.
         /// </summary>
-        public void add_OnLButtonDown(_ISpectrumViewEvents_OnLButtonDownEventHandler h)
+        public void add_OnLButtonDown(_ISpectrumViewEvents_OnLButtonDownEventHandler handler)
         {
             // Locking on this instance serializes every add and remove, so the list and the
             // connection point always change together.
@@ -50,7 +50,7 @@ namespace SPECTRUMVIEWLib
             {
                 // The connection point is found lazily on the first add, and again after the last
                 // handler has been removed.
-                if ((m_ConnectionPoint == null))
+                if (m_ConnectionPoint == null)
                 {
                     Init();
                 }
@@ -61,7 +61,7 @@ namespace SPECTRUMVIEWLib
                 m_ConnectionPoint.Advise(helper, out cookie);
                 // The cookie is what Unadvise later needs to drop this one connection.
                 helper.m_dwCookie = cookie;
-                helper.m_OnLButtonDownDelegate = h;
+                helper.m_OnLButtonDownDelegate = handler;
                 m_aEventSinkHelpers.Add(helper);
             }
             finally
@@ -70,29 +70,26 @@ namespace SPECTRUMVIEWLib
             }
         }
         
-        public void remove_OnLButtonDown(_ISpectrumViewEvents_OnLButtonDownEventHandler h)
+        public void remove_OnLButtonDown(_ISpectrumViewEvents_OnLButtonDownEventHandler handler)
         {
             System.Threading.Monitor.Enter(this);
             try
             {
                 // A null list means nothing was added since construction or since the last
                 // release, and removing does nothing.
-                if ((m_aEventSinkHelpers != null))
+                if (m_aEventSinkHelpers != null)
                 {
-                    int helperIndex = 0;
                     // The count is read before RemoveAt, so count == 1 means the helper being
                     // removed is the last one in the list.
                     int count = m_aEventSinkHelpers.Count;
-                    for (
-                    ; (helperIndex < count); 
-                    helperIndex = (helperIndex + 1))
+                    for (int helperIndex = 0; helperIndex < count; helperIndex++)
                     {
-                        _ISpectrumViewEvents_SinkHelper helper = ((_ISpectrumViewEvents_SinkHelper)(m_aEventSinkHelpers[helperIndex]));
+                        _ISpectrumViewEvents_SinkHelper helper = (_ISpectrumViewEvents_SinkHelper) m_aEventSinkHelpers[helperIndex];
                         // Delegate equality matches on the same target and method. If no helper
                         // matches, the call quietly does nothing.
-                        if (((helper != null) 
-                            && (helper.m_OnLButtonDownDelegate != null)) 
-                                    && helper.m_OnLButtonDownDelegate.Equals(h))
+                        if (helper != null
+                            && helper.m_OnLButtonDownDelegate != null
+                            && helper.m_OnLButtonDownDelegate.Equals(handler))
                         {
                             // The helper leaves the list before Unadvise, so if Unadvise throws,
                             // the list no longer holds it.
@@ -101,7 +98,7 @@ namespace SPECTRUMVIEWLib
                             // The list holds helpers for every event kind, so the connection point
                             // is released only when no handler of any kind remains, not when the
                             // last OnLButtonDown handler goes.
-                            if ((count == 1))
+                            if (count == 1)
                             {
                                 // This releases the runtime wrapper's reference to the connection
                                 // point now rather than at a later garbage collection.
@@ -129,12 +126,12 @@ namespace SPECTRUMVIEWLib
         /// <summary>
         /// Same add pattern as OnLButtonDown, storing the handler in the OnLButtonUp slot.
         /// </summary>
-        public void add_OnLButtonUp(_ISpectrumViewEvents_OnLButtonUpEventHandler h)
+        public void add_OnLButtonUp(_ISpectrumViewEvents_OnLButtonUpEventHandler handler)
         {
             System.Threading.Monitor.Enter(this);
             try
             {
-                if ((m_ConnectionPoint == null))
+                if (m_ConnectionPoint == null)
                 {
                     Init();
                 }
@@ -142,7 +139,7 @@ namespace SPECTRUMVIEWLib
                 int cookie = 0;
                 m_ConnectionPoint.Advise(helper, out cookie);
                 helper.m_dwCookie = cookie;
-                helper.m_OnLButtonUpDelegate = h;
+                helper.m_OnLButtonUpDelegate = handler;
                 m_aEventSinkHelpers.Add(helper);
             }
             finally
@@ -154,27 +151,24 @@ namespace SPECTRUMVIEWLib
         /// <summary>
         /// Same remove pattern as OnLButtonDown, matching only on the OnLButtonUp slot.
         /// </summary>
-        public void remove_OnLButtonUp(_ISpectrumViewEvents_OnLButtonUpEventHandler h)
+        public void remove_OnLButtonUp(_ISpectrumViewEvents_OnLButtonUpEventHandler handler)
         {
             System.Threading.Monitor.Enter(this);
             try
             {
-                if ((m_aEventSinkHelpers != null))
+                if (m_aEventSinkHelpers != null)
                 {
-                    int helperIndex = 0;
                     int count = m_aEventSinkHelpers.Count;
-                    for (
-                    ; (helperIndex < count); 
-                    helperIndex = (helperIndex + 1))
+                    for (int helperIndex = 0; helperIndex < count; helperIndex++)
                     {
-                        _ISpectrumViewEvents_SinkHelper helper = ((_ISpectrumViewEvents_SinkHelper)(m_aEventSinkHelpers[helperIndex]));
-                        if (((helper != null) 
-                            && (helper.m_OnLButtonUpDelegate != null)) 
-                                    && helper.m_OnLButtonUpDelegate.Equals(h))
+                        _ISpectrumViewEvents_SinkHelper helper = (_ISpectrumViewEvents_SinkHelper) m_aEventSinkHelpers[helperIndex];
+                        if (helper != null
+                            && helper.m_OnLButtonUpDelegate != null
+                            && helper.m_OnLButtonUpDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(helperIndex);
                             m_ConnectionPoint.Unadvise(helper.m_dwCookie);
-                            if ((count == 1))
+                            if (count == 1)
                             {
                                 System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
                                 m_ConnectionPoint = null;
@@ -194,12 +188,12 @@ namespace SPECTRUMVIEWLib
         /// <summary>
         /// Same add pattern as OnLButtonDown, storing the handler in the OnMouseMove slot.
         /// </summary>
-        public void add_OnMouseMove(_ISpectrumViewEvents_OnMouseMoveEventHandler h)
+        public void add_OnMouseMove(_ISpectrumViewEvents_OnMouseMoveEventHandler handler)
         {
             System.Threading.Monitor.Enter(this);
             try
             {
-                if ((m_ConnectionPoint == null))
+                if (m_ConnectionPoint == null)
                 {
                     Init();
                 }
@@ -207,7 +201,7 @@ namespace SPECTRUMVIEWLib
                 int cookie = 0;
                 m_ConnectionPoint.Advise(helper, out cookie);
                 helper.m_dwCookie = cookie;
-                helper.m_OnMouseMoveDelegate = h;
+                helper.m_OnMouseMoveDelegate = handler;
                 m_aEventSinkHelpers.Add(helper);
             }
             finally
@@ -219,27 +213,24 @@ namespace SPECTRUMVIEWLib
         /// <summary>
         /// Same remove pattern as OnLButtonDown, matching only on the OnMouseMove slot.
         /// </summary>
-        public void remove_OnMouseMove(_ISpectrumViewEvents_OnMouseMoveEventHandler h)
+        public void remove_OnMouseMove(_ISpectrumViewEvents_OnMouseMoveEventHandler handler)
         {
             System.Threading.Monitor.Enter(this);
             try
             {
-                if ((m_aEventSinkHelpers != null))
+                if (m_aEventSinkHelpers != null)
                 {
-                    int helperIndex = 0;
                     int count = m_aEventSinkHelpers.Count;
-                    for (
-                    ; (helperIndex < count); 
-                    helperIndex = (helperIndex + 1))
+                    for (int helperIndex = 0; helperIndex < count; helperIndex++)
                     {
-                        _ISpectrumViewEvents_SinkHelper helper = ((_ISpectrumViewEvents_SinkHelper)(m_aEventSinkHelpers[helperIndex]));
-                        if (((helper != null) 
-                            && (helper.m_OnMouseMoveDelegate != null)) 
-                                    && helper.m_OnMouseMoveDelegate.Equals(h))
+                        _ISpectrumViewEvents_SinkHelper helper = (_ISpectrumViewEvents_SinkHelper) m_aEventSinkHelpers[helperIndex];
+                        if (helper != null
+                            && helper.m_OnMouseMoveDelegate != null
+                            && helper.m_OnMouseMoveDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(helperIndex);
                             m_ConnectionPoint.Unadvise(helper.m_dwCookie);
-                            if ((count == 1))
+                            if (count == 1)
                             {
                                 System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
                                 m_ConnectionPoint = null;
@@ -259,12 +250,12 @@ namespace SPECTRUMVIEWLib
         /// <summary>
         /// Same add pattern as OnLButtonDown, storing the handler in the OnRButtonDown slot.
         /// </summary>
-        public void add_OnRButtonDown(_ISpectrumViewEvents_OnRButtonDownEventHandler h)
+        public void add_OnRButtonDown(_ISpectrumViewEvents_OnRButtonDownEventHandler handler)
         {
             System.Threading.Monitor.Enter(this);
             try
             {
-                if ((m_ConnectionPoint == null))
+                if (m_ConnectionPoint == null)
                 {
                     Init();
                 }
@@ -272,7 +263,7 @@ namespace SPECTRUMVIEWLib
                 int cookie = 0;
                 m_ConnectionPoint.Advise(helper, out cookie);
                 helper.m_dwCookie = cookie;
-                helper.m_OnRButtonDownDelegate = h;
+                helper.m_OnRButtonDownDelegate = handler;
                 m_aEventSinkHelpers.Add(helper);
             }
             finally
@@ -284,27 +275,24 @@ namespace SPECTRUMVIEWLib
         /// <summary>
         /// Same remove pattern as OnLButtonDown, matching only on the OnRButtonDown slot.
         /// </summary>
-        public void remove_OnRButtonDown(_ISpectrumViewEvents_OnRButtonDownEventHandler h)
+        public void remove_OnRButtonDown(_ISpectrumViewEvents_OnRButtonDownEventHandler handler)
         {
             System.Threading.Monitor.Enter(this);
             try
             {
-                if ((m_aEventSinkHelpers != null))
+                if (m_aEventSinkHelpers != null)
                 {
-                    int helperIndex = 0;
                     int count = m_aEventSinkHelpers.Count;
-                    for (
-                    ; (helperIndex < count); 
-                    helperIndex = (helperIndex + 1))
+                    for (int helperIndex = 0; helperIndex < count; helperIndex++)
                     {
-                        _ISpectrumViewEvents_SinkHelper helper = ((_ISpectrumViewEvents_SinkHelper)(m_aEventSinkHelpers[helperIndex]));
-                        if (((helper != null) 
-                            && (helper.m_OnRButtonDownDelegate != null)) 
-                                    && helper.m_OnRButtonDownDelegate.Equals(h))
+                        _ISpectrumViewEvents_SinkHelper helper = (_ISpectrumViewEvents_SinkHelper) m_aEventSinkHelpers[helperIndex];
+                        if (helper != null
+                            && helper.m_OnRButtonDownDelegate != null
+                            && helper.m_OnRButtonDownDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(helperIndex);
                             m_ConnectionPoint.Unadvise(helper.m_dwCookie);
-                            if ((count == 1))
+                            if (count == 1)
                             {
                                 System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
                                 m_ConnectionPoint = null;
@@ -324,12 +312,12 @@ namespace SPECTRUMVIEWLib
         /// <summary>
         /// Same add pattern as OnLButtonDown, storing the handler in the OnRButtonUp slot.
         /// </summary>
-        public void add_OnRButtonUp(_ISpectrumViewEvents_OnRButtonUpEventHandler h)
+        public void add_OnRButtonUp(_ISpectrumViewEvents_OnRButtonUpEventHandler handler)
         {
             System.Threading.Monitor.Enter(this);
             try
             {
-                if ((m_ConnectionPoint == null))
+                if (m_ConnectionPoint == null)
                 {
                     Init();
                 }
@@ -337,7 +325,7 @@ namespace SPECTRUMVIEWLib
                 int cookie = 0;
                 m_ConnectionPoint.Advise(helper, out cookie);
                 helper.m_dwCookie = cookie;
-                helper.m_OnRButtonUpDelegate = h;
+                helper.m_OnRButtonUpDelegate = handler;
                 m_aEventSinkHelpers.Add(helper);
             }
             finally
@@ -349,27 +337,24 @@ namespace SPECTRUMVIEWLib
         /// <summary>
         /// Same remove pattern as OnLButtonDown, matching only on the OnRButtonUp slot.
         /// </summary>
-        public void remove_OnRButtonUp(_ISpectrumViewEvents_OnRButtonUpEventHandler h)
+        public void remove_OnRButtonUp(_ISpectrumViewEvents_OnRButtonUpEventHandler handler)
         {
             System.Threading.Monitor.Enter(this);
             try
             {
-                if ((m_aEventSinkHelpers != null))
+                if (m_aEventSinkHelpers != null)
                 {
-                    int helperIndex = 0;
                     int count = m_aEventSinkHelpers.Count;
-                    for (
-                    ; (helperIndex < count); 
-                    helperIndex = (helperIndex + 1))
+                    for (int helperIndex = 0; helperIndex < count; helperIndex++)
                     {
-                        _ISpectrumViewEvents_SinkHelper helper = ((_ISpectrumViewEvents_SinkHelper)(m_aEventSinkHelpers[helperIndex]));
-                        if (((helper != null) 
-                            && (helper.m_OnRButtonUpDelegate != null)) 
-                                    && helper.m_OnRButtonUpDelegate.Equals(h))
+                        _ISpectrumViewEvents_SinkHelper helper = (_ISpectrumViewEvents_SinkHelper) m_aEventSinkHelpers[helperIndex];
+                        if (helper != null
+                            && helper.m_OnRButtonUpDelegate != null
+                            && helper.m_OnRButtonUpDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(helperIndex);
                             m_ConnectionPoint.Unadvise(helper.m_dwCookie);
-                            if ((count == 1))
+                            if (count == 1)
                             {
                                 System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
                                 m_ConnectionPoint = null;
@@ -389,12 +374,12 @@ namespace SPECTRUMVIEWLib
         /// <summary>
         /// Same add pattern as OnLButtonDown, storing the handler in the OnPeak slot.
         /// </summary>
-        public void add_OnPeak(_ISpectrumViewEvents_OnPeakEventHandler h)
+        public void add_OnPeak(_ISpectrumViewEvents_OnPeakEventHandler handler)
         {
             System.Threading.Monitor.Enter(this);
             try
             {
-                if ((m_ConnectionPoint == null))
+                if (m_ConnectionPoint == null)
                 {
                     Init();
                 }
@@ -402,7 +387,7 @@ namespace SPECTRUMVIEWLib
                 int cookie = 0;
                 m_ConnectionPoint.Advise(helper, out cookie);
                 helper.m_dwCookie = cookie;
-                helper.m_OnPeakDelegate = h;
+                helper.m_OnPeakDelegate = handler;
                 m_aEventSinkHelpers.Add(helper);
             }
             finally
@@ -414,27 +399,24 @@ namespace SPECTRUMVIEWLib
         /// <summary>
         /// Same remove pattern as OnLButtonDown, matching only on the OnPeak slot.
         /// </summary>
-        public void remove_OnPeak(_ISpectrumViewEvents_OnPeakEventHandler h)
+        public void remove_OnPeak(_ISpectrumViewEvents_OnPeakEventHandler handler)
         {
             System.Threading.Monitor.Enter(this);
             try
             {
-                if ((m_aEventSinkHelpers != null))
+                if (m_aEventSinkHelpers != null)
                 {
-                    int helperIndex = 0;
                     int count = m_aEventSinkHelpers.Count;
-                    for (
-                    ; (helperIndex < count); 
-                    helperIndex = (helperIndex + 1))
+                    for (int helperIndex = 0; helperIndex < count; helperIndex++)
                     {
-                        _ISpectrumViewEvents_SinkHelper helper = ((_ISpectrumViewEvents_SinkHelper)(m_aEventSinkHelpers[helperIndex]));
-                        if (((helper != null) 
-                            && (helper.m_OnPeakDelegate != null)) 
-                                    && helper.m_OnPeakDelegate.Equals(h))
+                        _ISpectrumViewEvents_SinkHelper helper = (_ISpectrumViewEvents_SinkHelper) m_aEventSinkHelpers[helperIndex];
+                        if (helper != null
+                            && helper.m_OnPeakDelegate != null
+                            && helper.m_OnPeakDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(helperIndex);
                             m_ConnectionPoint.Unadvise(helper.m_dwCookie);
-                            if ((count == 1))
+                            if (count == 1)
                             {
                                 System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
                                 m_ConnectionPoint = null;
@@ -455,7 +437,7 @@ namespace SPECTRUMVIEWLib
         {
             // The cast makes a QueryInterface call on a COM owner, so an owner without a
             // connection point container fails here with an InvalidCastException.
-            m_ConnectionPointContainer = ((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)(tc_Owner));
+            m_ConnectionPointContainer = (System.Runtime.InteropServices.ComTypes.IConnectionPointContainer) tc_Owner;
         }
 
         public void Dispose()
