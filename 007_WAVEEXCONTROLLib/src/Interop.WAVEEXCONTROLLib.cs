@@ -72,11 +72,11 @@ namespace WAVEEXCONTROLLib
             }
         }
 
-        public void OnDebug(string a, int b)
+        public void OnDebug(string Message, int lRefCode)
         {
             if (this.m_OnDebugDelegate != null)
             {
-                this.m_OnDebugDelegate(a, b);
+                this.m_OnDebugDelegate(Message, lRefCode);
             }
         }
 
@@ -88,27 +88,27 @@ namespace WAVEEXCONTROLLib
             }
         }
 
-        public void OnConvertProgress(int a, int b)
+        public void OnConvertProgress(int nProgress, int nProgressMax)
         {
             if (this.m_OnConvertProgressDelegate != null)
             {
-                this.m_OnConvertProgressDelegate(a, b);
+                this.m_OnConvertProgressDelegate(nProgress, nProgressMax);
             }
         }
 
-        public void OnPositionChange(int a, int b)
+        public void OnPositionChange(int NewPosition, int OldPosition)
         {
             if (this.m_OnPositionChangeDelegate != null)
             {
-                this.m_OnPositionChangeDelegate(a, b);
+                this.m_OnPositionChangeDelegate(NewPosition, OldPosition);
             }
         }
 
-        public void OnConvertStream(int a)
+        public void OnConvertStream(int NumberDataAvailable)
         {
             if (this.m_OnConvertStreamDelegate != null)
             {
-                this.m_OnConvertStreamDelegate(a);
+                this.m_OnConvertStreamDelegate(NumberDataAvailable);
             }
         }
 
@@ -183,7 +183,7 @@ namespace WAVEEXCONTROLLib
             // A failure here surfaces as an exception. m_ConnectionPoint and the list then stay as
             // they were, so the next subscription retries Init.
             this.m_ConnectionPointContainer.FindConnectionPoint(ref eventsIid, out connectionPoint);
-            this.m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)connectionPoint;
+            this.m_ConnectionPoint = connectionPoint;
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 
@@ -225,44 +225,33 @@ namespace WAVEEXCONTROLLib
                 if (this.m_aEventSinkHelpers != null)
                 {
                     int count = this.m_aEventSinkHelpers.Count;
-                    int index = 0;
-                    if (0 < count)
+                    for (int index = 0; index < count; index++)
                     {
-                        while (true)
+                        _IWaveExCtrlEvents_SinkHelper sinkHelper = (_IWaveExCtrlEvents_SinkHelper)this.m_aEventSinkHelpers[index];
+                        // Delegate equality compares target and method, so a new delegate made
+                        // from the same method on the same object still matches. Sinks for
+                        // other events fail the null test.
+                        if (sinkHelper.m_OnPlayDoneDelegate != null && sinkHelper.m_OnPlayDoneDelegate.Equals(eventSink))
                         {
-                            _IWaveExCtrlEvents_SinkHelper sinkHelper = (_IWaveExCtrlEvents_SinkHelper)this.m_aEventSinkHelpers[index];
-                            // Delegate equality compares target and method, so a new delegate made
-                            // from the same method on the same object still matches. Sinks for
-                            // other events fail the null test.
-                            if (sinkHelper.m_OnPlayDoneDelegate != null && sinkHelper.m_OnPlayDoneDelegate.Equals(eventSink))
+                            // The entry leaves the list before Unadvise runs. If Unadvise
+                            // throws, the list has already dropped the sink.
+                            this.m_aEventSinkHelpers.RemoveAt(index);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                            // count is the size before removal, so 1 means the list is now
+                            // empty. When other sinks remain, for this or any other event, the
+                            // shared connection point stays open.
+                            if (count == 1)
                             {
-                                // The entry leaves the list before Unadvise runs. If Unadvise
-                                // throws, the list has already dropped the sink.
-                                this.m_aEventSinkHelpers.RemoveAt(index);
-                                this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
-                                // count is the size before removal, so 1 means the list is now
-                                // empty. When other sinks remain, for this or any other event, the
-                                // shared connection point stays open.
-                                if (count == 1)
-                                {
-                                    // Releases the wrapper reference to the connection point. The
-                                    // fields are cleared next so that a later add runs Init again
-                                    // and gets a fresh one.
-                                    Marshal.ReleaseComObject(this.m_ConnectionPoint);
-                                    this.m_ConnectionPoint = null;
-                                    this.m_aEventSinkHelpers = null;
-                                }
-                                // Stops right after the removal, so the index never runs past the
-                                // shortened list.
-                                break;
+                                // Releases the wrapper reference to the connection point. The
+                                // fields are cleared next so that a later add runs Init again
+                                // and gets a fresh one.
+                                Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                                this.m_ConnectionPoint = null;
+                                this.m_aEventSinkHelpers = null;
                             }
-                            index++;
-                            // Bounded by the count taken before the loop. With no match, every
-                            // entry is checked once and the loop ends.
-                            if (index >= count)
-                            {
-                                break;
-                            }
+                            // Stops right after the removal, so the index never runs past the
+                            // shortened list.
+                            break;
                         }
                     }
                 }
@@ -293,29 +282,20 @@ namespace WAVEEXCONTROLLib
                 if (this.m_aEventSinkHelpers != null)
                 {
                     int count = this.m_aEventSinkHelpers.Count;
-                    int index = 0;
-                    if (0 < count)
+                    for (int index = 0; index < count; index++)
                     {
-                        while (true)
+                        _IWaveExCtrlEvents_SinkHelper sinkHelper = (_IWaveExCtrlEvents_SinkHelper)this.m_aEventSinkHelpers[index];
+                        if (sinkHelper.m_OnRecordDoneDelegate != null && sinkHelper.m_OnRecordDoneDelegate.Equals(eventSink))
                         {
-                            _IWaveExCtrlEvents_SinkHelper sinkHelper = (_IWaveExCtrlEvents_SinkHelper)this.m_aEventSinkHelpers[index];
-                            if (sinkHelper.m_OnRecordDoneDelegate != null && sinkHelper.m_OnRecordDoneDelegate.Equals(eventSink))
+                            this.m_aEventSinkHelpers.RemoveAt(index);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                            if (count == 1)
                             {
-                                this.m_aEventSinkHelpers.RemoveAt(index);
-                                this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
-                                if (count == 1)
-                                {
-                                    Marshal.ReleaseComObject(this.m_ConnectionPoint);
-                                    this.m_ConnectionPoint = null;
-                                    this.m_aEventSinkHelpers = null;
-                                }
-                                break;
+                                Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                                this.m_ConnectionPoint = null;
+                                this.m_aEventSinkHelpers = null;
                             }
-                            index++;
-                            if (index >= count)
-                            {
-                                break;
-                            }
+                            break;
                         }
                     }
                 }
@@ -346,29 +326,20 @@ namespace WAVEEXCONTROLLib
                 if (this.m_aEventSinkHelpers != null)
                 {
                     int count = this.m_aEventSinkHelpers.Count;
-                    int index = 0;
-                    if (0 < count)
+                    for (int index = 0; index < count; index++)
                     {
-                        while (true)
+                        _IWaveExCtrlEvents_SinkHelper sinkHelper = (_IWaveExCtrlEvents_SinkHelper)this.m_aEventSinkHelpers[index];
+                        if (sinkHelper.m_OnWaveInDataReadyDelegate != null && sinkHelper.m_OnWaveInDataReadyDelegate.Equals(eventSink))
                         {
-                            _IWaveExCtrlEvents_SinkHelper sinkHelper = (_IWaveExCtrlEvents_SinkHelper)this.m_aEventSinkHelpers[index];
-                            if (sinkHelper.m_OnWaveInDataReadyDelegate != null && sinkHelper.m_OnWaveInDataReadyDelegate.Equals(eventSink))
+                            this.m_aEventSinkHelpers.RemoveAt(index);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                            if (count == 1)
                             {
-                                this.m_aEventSinkHelpers.RemoveAt(index);
-                                this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
-                                if (count == 1)
-                                {
-                                    Marshal.ReleaseComObject(this.m_ConnectionPoint);
-                                    this.m_ConnectionPoint = null;
-                                    this.m_aEventSinkHelpers = null;
-                                }
-                                break;
+                                Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                                this.m_ConnectionPoint = null;
+                                this.m_aEventSinkHelpers = null;
                             }
-                            index++;
-                            if (index >= count)
-                            {
-                                break;
-                            }
+                            break;
                         }
                     }
                 }
@@ -399,29 +370,20 @@ namespace WAVEEXCONTROLLib
                 if (this.m_aEventSinkHelpers != null)
                 {
                     int count = this.m_aEventSinkHelpers.Count;
-                    int index = 0;
-                    if (0 < count)
+                    for (int index = 0; index < count; index++)
                     {
-                        while (true)
+                        _IWaveExCtrlEvents_SinkHelper sinkHelper = (_IWaveExCtrlEvents_SinkHelper)this.m_aEventSinkHelpers[index];
+                        if (sinkHelper.m_OnWaveOutRequestDataDelegate != null && sinkHelper.m_OnWaveOutRequestDataDelegate.Equals(eventSink))
                         {
-                            _IWaveExCtrlEvents_SinkHelper sinkHelper = (_IWaveExCtrlEvents_SinkHelper)this.m_aEventSinkHelpers[index];
-                            if (sinkHelper.m_OnWaveOutRequestDataDelegate != null && sinkHelper.m_OnWaveOutRequestDataDelegate.Equals(eventSink))
+                            this.m_aEventSinkHelpers.RemoveAt(index);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                            if (count == 1)
                             {
-                                this.m_aEventSinkHelpers.RemoveAt(index);
-                                this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
-                                if (count == 1)
-                                {
-                                    Marshal.ReleaseComObject(this.m_ConnectionPoint);
-                                    this.m_ConnectionPoint = null;
-                                    this.m_aEventSinkHelpers = null;
-                                }
-                                break;
+                                Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                                this.m_ConnectionPoint = null;
+                                this.m_aEventSinkHelpers = null;
                             }
-                            index++;
-                            if (index >= count)
-                            {
-                                break;
-                            }
+                            break;
                         }
                     }
                 }
@@ -452,29 +414,20 @@ namespace WAVEEXCONTROLLib
                 if (this.m_aEventSinkHelpers != null)
                 {
                     int count = this.m_aEventSinkHelpers.Count;
-                    int index = 0;
-                    if (0 < count)
+                    for (int index = 0; index < count; index++)
                     {
-                        while (true)
+                        _IWaveExCtrlEvents_SinkHelper sinkHelper = (_IWaveExCtrlEvents_SinkHelper)this.m_aEventSinkHelpers[index];
+                        if (sinkHelper.m_OnDebugDelegate != null && sinkHelper.m_OnDebugDelegate.Equals(eventSink))
                         {
-                            _IWaveExCtrlEvents_SinkHelper sinkHelper = (_IWaveExCtrlEvents_SinkHelper)this.m_aEventSinkHelpers[index];
-                            if (sinkHelper.m_OnDebugDelegate != null && sinkHelper.m_OnDebugDelegate.Equals(eventSink))
+                            this.m_aEventSinkHelpers.RemoveAt(index);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                            if (count == 1)
                             {
-                                this.m_aEventSinkHelpers.RemoveAt(index);
-                                this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
-                                if (count == 1)
-                                {
-                                    Marshal.ReleaseComObject(this.m_ConnectionPoint);
-                                    this.m_ConnectionPoint = null;
-                                    this.m_aEventSinkHelpers = null;
-                                }
-                                break;
+                                Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                                this.m_ConnectionPoint = null;
+                                this.m_aEventSinkHelpers = null;
                             }
-                            index++;
-                            if (index >= count)
-                            {
-                                break;
-                            }
+                            break;
                         }
                     }
                 }
@@ -505,29 +458,20 @@ namespace WAVEEXCONTROLLib
                 if (this.m_aEventSinkHelpers != null)
                 {
                     int count = this.m_aEventSinkHelpers.Count;
-                    int index = 0;
-                    if (0 < count)
+                    for (int index = 0; index < count; index++)
                     {
-                        while (true)
+                        _IWaveExCtrlEvents_SinkHelper sinkHelper = (_IWaveExCtrlEvents_SinkHelper)this.m_aEventSinkHelpers[index];
+                        if (sinkHelper.m_OnRecordTimeOutDelegate != null && sinkHelper.m_OnRecordTimeOutDelegate.Equals(eventSink))
                         {
-                            _IWaveExCtrlEvents_SinkHelper sinkHelper = (_IWaveExCtrlEvents_SinkHelper)this.m_aEventSinkHelpers[index];
-                            if (sinkHelper.m_OnRecordTimeOutDelegate != null && sinkHelper.m_OnRecordTimeOutDelegate.Equals(eventSink))
+                            this.m_aEventSinkHelpers.RemoveAt(index);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                            if (count == 1)
                             {
-                                this.m_aEventSinkHelpers.RemoveAt(index);
-                                this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
-                                if (count == 1)
-                                {
-                                    Marshal.ReleaseComObject(this.m_ConnectionPoint);
-                                    this.m_ConnectionPoint = null;
-                                    this.m_aEventSinkHelpers = null;
-                                }
-                                break;
+                                Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                                this.m_ConnectionPoint = null;
+                                this.m_aEventSinkHelpers = null;
                             }
-                            index++;
-                            if (index >= count)
-                            {
-                                break;
-                            }
+                            break;
                         }
                     }
                 }
@@ -558,29 +502,20 @@ namespace WAVEEXCONTROLLib
                 if (this.m_aEventSinkHelpers != null)
                 {
                     int count = this.m_aEventSinkHelpers.Count;
-                    int index = 0;
-                    if (0 < count)
+                    for (int index = 0; index < count; index++)
                     {
-                        while (true)
+                        _IWaveExCtrlEvents_SinkHelper sinkHelper = (_IWaveExCtrlEvents_SinkHelper)this.m_aEventSinkHelpers[index];
+                        if (sinkHelper.m_OnConvertProgressDelegate != null && sinkHelper.m_OnConvertProgressDelegate.Equals(eventSink))
                         {
-                            _IWaveExCtrlEvents_SinkHelper sinkHelper = (_IWaveExCtrlEvents_SinkHelper)this.m_aEventSinkHelpers[index];
-                            if (sinkHelper.m_OnConvertProgressDelegate != null && sinkHelper.m_OnConvertProgressDelegate.Equals(eventSink))
+                            this.m_aEventSinkHelpers.RemoveAt(index);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                            if (count == 1)
                             {
-                                this.m_aEventSinkHelpers.RemoveAt(index);
-                                this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
-                                if (count == 1)
-                                {
-                                    Marshal.ReleaseComObject(this.m_ConnectionPoint);
-                                    this.m_ConnectionPoint = null;
-                                    this.m_aEventSinkHelpers = null;
-                                }
-                                break;
+                                Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                                this.m_ConnectionPoint = null;
+                                this.m_aEventSinkHelpers = null;
                             }
-                            index++;
-                            if (index >= count)
-                            {
-                                break;
-                            }
+                            break;
                         }
                     }
                 }
@@ -611,29 +546,20 @@ namespace WAVEEXCONTROLLib
                 if (this.m_aEventSinkHelpers != null)
                 {
                     int count = this.m_aEventSinkHelpers.Count;
-                    int index = 0;
-                    if (0 < count)
+                    for (int index = 0; index < count; index++)
                     {
-                        while (true)
+                        _IWaveExCtrlEvents_SinkHelper sinkHelper = (_IWaveExCtrlEvents_SinkHelper)this.m_aEventSinkHelpers[index];
+                        if (sinkHelper.m_OnPositionChangeDelegate != null && sinkHelper.m_OnPositionChangeDelegate.Equals(eventSink))
                         {
-                            _IWaveExCtrlEvents_SinkHelper sinkHelper = (_IWaveExCtrlEvents_SinkHelper)this.m_aEventSinkHelpers[index];
-                            if (sinkHelper.m_OnPositionChangeDelegate != null && sinkHelper.m_OnPositionChangeDelegate.Equals(eventSink))
+                            this.m_aEventSinkHelpers.RemoveAt(index);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                            if (count == 1)
                             {
-                                this.m_aEventSinkHelpers.RemoveAt(index);
-                                this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
-                                if (count == 1)
-                                {
-                                    Marshal.ReleaseComObject(this.m_ConnectionPoint);
-                                    this.m_ConnectionPoint = null;
-                                    this.m_aEventSinkHelpers = null;
-                                }
-                                break;
+                                Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                                this.m_ConnectionPoint = null;
+                                this.m_aEventSinkHelpers = null;
                             }
-                            index++;
-                            if (index >= count)
-                            {
-                                break;
-                            }
+                            break;
                         }
                     }
                 }
@@ -664,29 +590,20 @@ namespace WAVEEXCONTROLLib
                 if (this.m_aEventSinkHelpers != null)
                 {
                     int count = this.m_aEventSinkHelpers.Count;
-                    int index = 0;
-                    if (0 < count)
+                    for (int index = 0; index < count; index++)
                     {
-                        while (true)
+                        _IWaveExCtrlEvents_SinkHelper sinkHelper = (_IWaveExCtrlEvents_SinkHelper)this.m_aEventSinkHelpers[index];
+                        if (sinkHelper.m_OnConvertStreamDelegate != null && sinkHelper.m_OnConvertStreamDelegate.Equals(eventSink))
                         {
-                            _IWaveExCtrlEvents_SinkHelper sinkHelper = (_IWaveExCtrlEvents_SinkHelper)this.m_aEventSinkHelpers[index];
-                            if (sinkHelper.m_OnConvertStreamDelegate != null && sinkHelper.m_OnConvertStreamDelegate.Equals(eventSink))
+                            this.m_aEventSinkHelpers.RemoveAt(index);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                            if (count == 1)
                             {
-                                this.m_aEventSinkHelpers.RemoveAt(index);
-                                this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
-                                if (count == 1)
-                                {
-                                    Marshal.ReleaseComObject(this.m_ConnectionPoint);
-                                    this.m_ConnectionPoint = null;
-                                    this.m_aEventSinkHelpers = null;
-                                }
-                                break;
+                                Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                                this.m_ConnectionPoint = null;
+                                this.m_aEventSinkHelpers = null;
                             }
-                            index++;
-                            if (index >= count)
-                            {
-                                break;
-                            }
+                            break;
                         }
                     }
                 }
