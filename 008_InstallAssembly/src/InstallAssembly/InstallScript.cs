@@ -177,7 +177,7 @@ namespace InstallAssembly
 		{
 			IWshRuntimeLibrary.WshShell wshshell;
 			IWshRuntimeLibrary.IWshShortcut iShortcut;
-			object desktopPath = Environment.GetFolderPath(Environment.SpecialFolder.Desktop);
+			string desktopPath = Environment.GetFolderPath(Environment.SpecialFolder.Desktop);
 			try
 			{
 				wshshell = new IWshRuntimeLibrary.WshShellClass();
@@ -200,7 +200,7 @@ namespace InstallAssembly
 		//Remove Desktop Icon
 		private void RemoveDesktopIcon(InstallerCustomParameters customParameters)
 		{
-			object desktopPath = Environment.GetFolderPath(Environment.SpecialFolder.Desktop);
+			string desktopPath = Environment.GetFolderPath(Environment.SpecialFolder.Desktop);
 			
 			try
 			{
@@ -219,7 +219,7 @@ namespace InstallAssembly
 		{
 			IWshRuntimeLibrary.WshShell wshshell;
 			IWshRuntimeLibrary.IWshShortcut iShortcut;
-			object programsPath = FolderPath(Environment.SpecialFolder.Programs);
+			string programsPath = FolderPath(Environment.SpecialFolder.Programs);
             string productNameFolderPath = programsPath + @"\" + Manufacturer;
 
             // This runs outside the try, so a failure here reaches the catch in Install and the
@@ -248,7 +248,7 @@ namespace InstallAssembly
 		//Remove StartMenu Icon
 		private void RemoveStartMenuIcon(InstallerCustomParameters customParameters)
 		{
-			object programsPath = FolderPath(Environment.SpecialFolder.Programs);
+			string programsPath = FolderPath(Environment.SpecialFolder.Programs);
             string productNameFolderPath = programsPath + @"\" + Manufacturer;
 
 			if (customParameters.StartMenuIcon == 1)

@@ -85,7 +85,7 @@ namespace InstallScript
 			fInfo = new FLASHWINFO();
 
 			// The API requires cbSize to hold the size of the structure.
-			fInfo.cbSize = Convert.ToInt32(Marshal.SizeOf(fInfo));
+			fInfo.cbSize = Marshal.SizeOf(fInfo);
 			fInfo.hwnd = this.Handle;
 			// A count of 0 stops the flashing.
 			fInfo.dwFlags = FlashCount == 0 ? FLASHW_STOP : FLASHW_ALL;
