@@ -53,7 +53,7 @@ Public NotInheritable Class LanguageManager
     Structure Other
         Dim DirectForward As String
         Dim Rings As String
-        Dim YourPhone As STring
+        Dim YourPhone As String
     End Structure
     ''' <summary>
     ''' Title and Info are shared by every step, and each step structure embeds them as Base.
@@ -106,7 +106,7 @@ Public NotInheritable Class LanguageManager
     ''' Filled from the AddReceiveNumberTitle and AddReceiveNumberInfo elements and returned by
     ''' WStepReceiveList.
     ''' </summary>
-    Dim mWStepRecieveList As StepReceiveList
+    Dim mWStepReceiveList As StepReceiveList
     Dim mWStepConfirmation As StepConfirmation
     Dim mWOther As Other
     Dim mSupportedLanguages As New List(Of LanguageInfo)
@@ -201,8 +201,8 @@ Public NotInheritable Class LanguageManager
         mWStepPhoneToSkype.ReceiveAny = WizardData.SelectSingleNode("PhoneToSkypeReceiveAny").InnerText
         mWStepPhoneToSkype.ReceiveOnly = WizardData.SelectSingleNode("PhoneToSkypeReceiveOnly").InnerText
 
-        mWStepRecieveList.Base.Title = WizardData.SelectSingleNode("AddReceiveNumberTitle").InnerText
-        mWStepRecieveList.Base.Info = WizardData.SelectSingleNode("AddReceiveNumberInfo").InnerText
+        mWStepReceiveList.Base.Title = WizardData.SelectSingleNode("AddReceiveNumberTitle").InnerText
+        mWStepReceiveList.Base.Info = WizardData.SelectSingleNode("AddReceiveNumberInfo").InnerText
 
         mWStepConfirmation.Base.Title = WizardData.SelectSingleNode("FinalConfirmationTitle").InnerText
         mWStepConfirmation.Base.Info = WizardData.SelectSingleNode("FinalConfirmationInfo").InnerText
@@ -252,10 +252,10 @@ Public NotInheritable Class LanguageManager
 
     Private Sub GetSupportedLanguages()
         Dim ResourceName As String
-        Dim Test As ResourceManager = New ResourceManager("SettingsWizard.Resources", System.Reflection.Assembly.GetExecutingAssembly())
+        Dim Manager As ResourceManager = New ResourceManager("SettingsWizard.Resources", System.Reflection.Assembly.GetExecutingAssembly())
         ' tryParents is True, so cultures with no resource set of their own fall back to the
         ' neutral embedded set. The language list then does not depend on the machine's culture.
-        Dim ResourceSet As System.Resources.ResourceSet = Test.GetResourceSet(System.Windows.Forms.Application.CurrentCulture, True, True)
+        Dim ResourceSet As System.Resources.ResourceSet = Manager.GetResourceSet(System.Windows.Forms.Application.CurrentCulture, True, True)
         Dim resourceReader As System.Collections.IDictionaryEnumerator = ResourceSet.GetEnumerator()
         Dim i As Integer = 0
         While resourceReader.MoveNext()
@@ -318,7 +318,7 @@ Public NotInheritable Class LanguageManager
     End Property
     Public ReadOnly Property WStepReceiveList() As StepReceiveList
         Get
-            Return mWStepRecieveList
+            Return mWStepReceiveList
         End Get
     End Property
     Public ReadOnly Property WStepConfirmation() As StepConfirmation

@@ -21,7 +21,7 @@ Partial Class Step1_PIN_Code
     Private Sub InitializeComponent()
         Me.txtSIMPIN2 = New System.Windows.Forms.TextBox()
         Me.txtSIMPIN1 = New System.Windows.Forms.TextBox()
-        Me.Label2 = New System.Windows.Forms.Label()
+        Me.lblPINConfirm = New System.Windows.Forms.Label()
         Me.lblSIMPIN = New System.Windows.Forms.Label()
         Me.lblErrorMsg = New System.Windows.Forms.Label()
         Me.SuspendLayout()
@@ -44,15 +44,15 @@ Partial Class Step1_PIN_Code
         Me.txtSIMPIN1.Size = New System.Drawing.Size(88, 20)
         Me.txtSIMPIN1.TabIndex = 14
         '
-        'Label2
+        'lblPINConfirm
         '
-        Me.Label2.AutoSize = True
-        Me.Label2.BackColor = System.Drawing.Color.Transparent
-        Me.Label2.Location = New System.Drawing.Point(200, 173)
-        Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(91, 13)
-        Me.Label2.TabIndex = 13
-        Me.Label2.Text = "Confirm SIM PIN :"
+        Me.lblPINConfirm.AutoSize = True
+        Me.lblPINConfirm.BackColor = System.Drawing.Color.Transparent
+        Me.lblPINConfirm.Location = New System.Drawing.Point(200, 173)
+        Me.lblPINConfirm.Name = "lblPINConfirm"
+        Me.lblPINConfirm.Size = New System.Drawing.Size(91, 13)
+        Me.lblPINConfirm.TabIndex = 13
+        Me.lblPINConfirm.Text = "Confirm SIM PIN :"
         '
         'lblSIMPIN
         '
@@ -83,12 +83,12 @@ Partial Class Step1_PIN_Code
         Me.Controls.Add(Me.lblErrorMsg)
         Me.Controls.Add(Me.txtSIMPIN2)
         Me.Controls.Add(Me.txtSIMPIN1)
-        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.lblPINConfirm)
         Me.Controls.Add(Me.lblSIMPIN)
         Me.Name = "Step1_PIN_Code"
         Me.Text = "IxveNor Settings Wizard"
         Me.Controls.SetChildIndex(Me.lblSIMPIN, 0)
-        Me.Controls.SetChildIndex(Me.Label2, 0)
+        Me.Controls.SetChildIndex(Me.lblPINConfirm, 0)
         Me.Controls.SetChildIndex(Me.txtSIMPIN1, 0)
         Me.Controls.SetChildIndex(Me.txtSIMPIN2, 0)
         Me.Controls.SetChildIndex(Me.lblErrorMsg, 0)
@@ -98,7 +98,7 @@ Partial Class Step1_PIN_Code
     End Sub
     Friend WithEvents txtSIMPIN2 As System.Windows.Forms.TextBox
     Friend WithEvents txtSIMPIN1 As System.Windows.Forms.TextBox
-    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents lblPINConfirm As System.Windows.Forms.Label
     Friend WithEvents lblSIMPIN As System.Windows.Forms.Label
     Friend WithEvents lblErrorMsg As System.Windows.Forms.Label
 End Class

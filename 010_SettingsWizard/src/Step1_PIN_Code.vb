@@ -13,7 +13,7 @@ Public Class Step1_PIN_Code
         lblTitle.Text = LanguageModel.WStepPinCode.Base.Title
         lblInfo.Text = LanguageModel.WStepPinCode.Base.Info
         lblSIMPIN.Text = LanguageModel.WStepPinCode.PINEnter
-        Label2.Text = LanguageModel.WStepPinCode.PINConfirm
+        lblPINConfirm.Text = LanguageModel.WStepPinCode.PINConfirm
 
     End Sub
 

@@ -48,8 +48,8 @@ Partial Public Class Step5_Add_Numbers_To_recieve_calls
 
         ' Accepts digits with optional leading plus signs only: "+4912345" passes, "0049 123" or
         ' "123-45" fails.
-        Dim r As New Regex("^[+]*[0-9]+$")
-        If Not r.IsMatch(txtAddNumber.Text) Then ' input not valid
+        Dim NumberRegExpression As New Regex("^[+]*[0-9]+$")
+        If Not NumberRegExpression.IsMatch(txtAddNumber.Text) Then ' input not valid
             lblErrorMsg.Text = LanguageModel.WErrors.NumberInvalid
             lblErrorMsg.Visible = True
             Exit Sub
