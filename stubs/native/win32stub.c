@@ -391,7 +391,7 @@ int FlashWindowEx(void *info) { return 0; }
 void *GetSystemMenu(void *hwnd, int revert) { return NULL; }
 int EnableMenuItem(void *menu, int item, int enable) { return -1; }
 
-/* Device notifications (DeviceMonitor, MainForm.6.vb): the modem is the port the modem stand-in
+/* Device notifications (DeviceMonitor, MainForm.WebSettings.vb): the modem is the port the modem stand-in
  * makes, $VELVAVAN_MODEM_PORT. Its coming and going is posted to each registered window as
  * WM_DEVICECHANGE, arrival or removal, as Windows tells of a USB device. */
 #define WM_DEVICECHANGE 0x219

@@ -13,9 +13,6 @@ Namespace VelvaVan
         Inherits System.Windows.Forms.Form
         Implements ISettingsView
 
-#Region " Windows Form Designer generated code "
-#End Region
-
 #Region "Initialization"
         'init language
         Private Sub InitLanguage()

@@ -10,15 +10,6 @@ Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
     Implements ISettingsView
 
-#Region " Windows Form Designer generated code "
-
-#End Region
-
-
-#Region "Tray Handling"
-
-#End Region
-
     Public WithEvents TrayIcon As TrayNotifier
     ''' <summary>
     ''' Assigning a new instance to this WithEvents field moves every Handles-bound handler to it,
