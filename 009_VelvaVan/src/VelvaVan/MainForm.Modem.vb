@@ -320,7 +320,7 @@ Partial Public Class MainForm
             pbLevel2.BringToFront()
             ChangeToolTip(pbLevel2, Value)
         End If
-        If Value > MIN_MIC_VOLUME Then
+        If Value > 10 Then
             pbLevel3.BringToFront()
             ChangeToolTip(pbLevel3, Value)
         End If
@@ -386,7 +386,7 @@ Partial Public Class MainForm
         Else
             Return False
         End If
-        Me.WaveExCtrl.RecordFormat.FormatIndex = CType(32, WAVEEXCONTROLLib.WAVEFORMAT_INDEX)
+        Me.WaveExCtrl.RecordFormat.FormatIndex = WAVEEXCONTROLLib.WAVEFORMAT_INDEX.WF_PCM_44kHz8BitMono
         Me.WaveExCtrl.RecordBufferLength = 2048
 
         With Me.PhoneToneDecoder

@@ -411,13 +411,13 @@ Partial Public Class MainForm
 
     Private Sub MainForm_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Resize
         ' The width is fixed at 368. Each panel sits 30 pixels above the bottom of the tab, and
-        ' each list fills the space above its panel minus MIN_MIC_VOLUME.
+        ' each list fills the space above its panel less 10 pixels.
         Me.Width = 368
         Me.tabMain.Height = Me.StatusStrip1.Location.Y - Me.tabMain.Location.Y
         Me.panelContacts.Location = New Point(Me.panelContacts.Location.X, Me.tabMain.Height - Me.panelContacts.Height - 30)
         Me.panelHistory.Location = New Point(Me.panelContacts.Location.X, Me.tabMain.Height - Me.panelHistory.Height - 30)
-        Me.lviewContacts.Height = Me.panelContacts.Location.Y - Me.lviewContacts.Location.Y - MainForm.MIN_MIC_VOLUME
-        Me.txtBoxLog.Height = Me.panelHistory.Location.Y - Me.txtBoxLog.Location.Y - MainForm.MIN_MIC_VOLUME
+        Me.lviewContacts.Height = Me.panelContacts.Location.Y - Me.lviewContacts.Location.Y - 10
+        Me.txtBoxLog.Height = Me.panelHistory.Location.Y - Me.txtBoxLog.Location.Y - 10
     End Sub
 
     Private Sub MainForm_SizeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.SizeChanged
