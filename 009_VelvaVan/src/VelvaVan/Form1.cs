@@ -604,8 +604,8 @@ namespace Velvavan
 			if (options != null)
 			{
 				options.GetSize();
-				wS = (float)((float)(options.Width)/(float)(240));
-				hS = (float)((float)(options.Height)/(float)(320));
+				wS = options.Width / 240f;
+				hS = options.Height / 320f;
 				if (hS < 1)
 				{
 					hS = 1;
@@ -639,8 +639,8 @@ namespace Velvavan
 			mouseTimer.Enabled = true;
 
 			//Menu
-			float wS = (float)((float)(options.Width)/(float)(240));
-			float hS = (float)((float)(options.Height)/(float)(320));
+			float wS = options.Width / 240f;
+			float hS = options.Height / 320f;
 			if (hS < 1)
 			{
 				hS = 1;
